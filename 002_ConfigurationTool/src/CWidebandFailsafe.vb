@@ -390,6 +390,11 @@ Public Class CWidebandFailsafe
         Alarm
     End Enum
 
+    Public Enum eAFRMode
+        AFR = 0
+        Lambda = 1
+    End Enum
+
     Public Enum eGaugeMaxPressure
         FACEPLATE_500 = 0
         FACEPLATE_1000

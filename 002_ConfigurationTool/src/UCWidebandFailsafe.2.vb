@@ -344,13 +344,13 @@ Partial Public Class UCWidebandFailsafe
 
         ' Any status other than these three leaves the previous image and text in place.
         Select Case m_WidebandFailsafe.PeriodicData.SystemStatus
-            Case SDDigitalStatus.SystemStatus.eAlarm
+            Case CWidebandFailsafe.eSystemStatus.Alarm
                 picSystemStatus.BackgroundImage = m_REDLED
                 lblSystemStatus.Text = "Alarm Triggered!"
-            Case SDDigitalStatus.SystemStatus.eArm
+            Case CWidebandFailsafe.eSystemStatus.Ready
                 picSystemStatus.BackgroundImage = m_GREENLED
                 lblSystemStatus.Text = "System Ready"
-            Case SDDigitalStatus.SystemStatus.eNormal
+            Case CWidebandFailsafe.eSystemStatus.Offline
                 picSystemStatus.BackgroundImage = m_GREYLED
                 lblSystemStatus.Text = "Offline"
         End Select

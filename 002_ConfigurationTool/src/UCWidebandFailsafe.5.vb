@@ -12,18 +12,6 @@ Partial Public Class UCWidebandFailsafe
 
 #End Region
 
-#Region " TChart Member Declarations "
-
-    Private Const m_MAXCHARTPOINTS As Int32 = 5000
-
-#End Region
-
-#Region " Enumerated Type Declarations "
-
-    Private Declare Function HideCaret Lib "user32" Alias "HideCaret" (ByVal hwnd As Int32) As Int32
-
-#End Region
-
     ''' <summary>
     ''' Copies the control values into the device configuration. It does nothing until a device
     ''' object is set. Each branch below writes only for the values it lists, so any other selection
@@ -123,7 +111,7 @@ Partial Public Class UCWidebandFailsafe
 
     ''' <summary>
     ''' Adds one point taken from the log at index m_MAXCHARTPOINTS. Both bar modes plot
-    ''' Pressure_BAR, and both inHg modes plot MAP.
+    ''' Pressure_BAR, and both inHg modes plot Pressure_PSIgInHg.
     ''' </summary>
     Private Sub TCAddLoggedPoints(ByRef Data As CDataLog)
         If m_PressureMode = ePressureMode.Bar Or m_PressureMode = ePressureMode.VACbar Then
@@ -137,9 +125,9 @@ Partial Public Class UCWidebandFailsafe
         ElseIf m_PressureMode = ePressureMode.inHgPSIg Or m_PressureMode = ePressureMode.VACinHg Then
 
             If m_AFRMode = eAFRMode.AFR Then
-                TCAFRPoints.Add(Data.MAP(m_MAXCHARTPOINTS), Data.AFR(m_MAXCHARTPOINTS))
+                TCAFRPoints.Add(Data.Pressure_PSIgInHg(m_MAXCHARTPOINTS), Data.AFR(m_MAXCHARTPOINTS))
             ElseIf m_AFRMode = eAFRMode.Lambda Then
-                TCAFRPoints.Add(Data.MAP(m_MAXCHARTPOINTS), Data.Lambda(m_MAXCHARTPOINTS))
+                TCAFRPoints.Add(Data.Pressure_PSIgInHg(m_MAXCHARTPOINTS), Data.Lambda(m_MAXCHARTPOINTS))
             End If
 
         End If

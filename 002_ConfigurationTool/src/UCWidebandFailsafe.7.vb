@@ -6,17 +6,6 @@ Partial Public Class UCWidebandFailsafe
     Inherits System.Windows.Forms.UserControl
     Implements IUCDevice
 
-#Region " Declarations "
-
-    ''' <summary>
-    ''' The arc is drawn from Minimum - 0.2 to Maximum + 0.8, so even a one-step range has width 1.
-    ''' For example, 5–5 draws from 4.8 to 5.8.
-    ''' </summary>
-    Private Const m_LEDBarGraphMaxOffset As Single = 0.8F
-    Private Const m_LEDBarGraphMinOffset As Single = 0.19999999F
-
-#End Region
-
 
 #Region "Pre-Red-LED View Ctrl"
 

@@ -28,14 +28,6 @@ Partial Public Class UCWidebandFailsafe
 #Region " Fields "
 
     ''' <summary>
-    ''' The gauge band is drawn from slider Minimum minus 0.2 to slider Maximum plus 0.8. For
-    ''' example, a slider at 10..12 gives a band of 9.8..12.8, so even a single value shows as a
-    ''' band one unit wide.
-    ''' </summary>
-    Private Const m_LEDBarGraphMaxOffset As Single = 0.8
-    Private Const m_LEDBarGraphMinOffset As Single = 0.19999999
-
-    ''' <summary>
     ''' None is -1, so the real modes start at 0: inHgPSIg=0, Bar=1, VACinHg=2, VACbar=3.
     ''' </summary>
     Private Enum ePressureMode
@@ -53,6 +45,14 @@ Partial Public Class UCWidebandFailsafe
         None = -1
         AFR
         Lambda
+    End Enum
+
+    ''' <summary>
+    ''' The LSInvert values: 1 turns the ground output off when the alarm is triggered.
+    ''' </summary>
+    Private Enum ePolarity
+        OutputWhenStatusIsHigh = 0
+        OutputWhenStatusIsLow = 1
     End Enum
 
     Private Enum eCurrentDragPointSeries

@@ -1,0 +1,121 @@
+using System;
+using System.Collections.Generic;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+
+namespace GALRILOR.Emerald4
+{
+	public enum STFLoggingRates
+	{
+		Hz200 = 200
+	}
+
+	public enum STFMinMaxMode
+	{
+		AutoMinAutoMax
+	}
+
+	public enum STFMarkType
+	{
+		LoggingPaused
+	}
+
+	/// <summary>
+	/// A point in time, in milliseconds from the start of the log, where something happened.
+	/// </summary>
+	public class STFMark
+	{
+		public STFMarkType Type { get; private set; }
+
+		public uint Milliseconds { get; private set; }
+
+		public STFMark(STFMarkType type, uint milliseconds)
+		{
+			Type = type;
+			Milliseconds = milliseconds;
+		}
+	}
+
+	/// <summary>
+	/// One logged channel: its name, sample rate, units, display range and values.
+	/// </summary>
+	public class STFChannel
+	{
+		public string Name { get; private set; }
+
+		public STFLoggingRates Rate { get; private set; }
+
+		public string Units { get; private set; }
+
+		public double Minimum { get; private set; }
+
+		public double Maximum { get; private set; }
+
+		public double[] Values { get; private set; }
+
+		/// <summary>
+		/// In AutoMinAutoMax mode the range is taken from the data; min and max stand only for
+		/// a channel with no data.
+		/// </summary>
+		public static STFChannel Create<T>(string name, STFLoggingRates rate, string units, T[] data, STFMinMaxMode minMaxMode, double min, double max) where T : IConvertible
+		{
+			double[] values = data.Select(v => v.ToDouble(CultureInfo.InvariantCulture)).ToArray();
+			bool auto = minMaxMode == STFMinMaxMode.AutoMinAutoMax && values.Length > 0;
+			return new STFChannel
+			{
+				Name = name,
+				Rate = rate,
+				Units = units,
+				Values = values,
+				Minimum = auto ? values.Min() : min,
+				Maximum = auto ? values.Max() : max
+			};
+		}
+	}
+
+	/// <summary>
+	/// A log of channels, marks and notes, written as one plain text file.
+	/// </summary>
+	public class STFLog
+	{
+		public List<STFChannel> Channels { get; private set; }
+
+		public List<STFMark> Marks { get; private set; }
+
+		public string Notes { get; set; }
+
+		public STFLog()
+		{
+			Channels = new List<STFChannel>();
+			Marks = new List<STFMark>();
+			Notes = string.Empty;
+		}
+
+		public void WriteToFile(string path)
+		{
+			CultureInfo inv = CultureInfo.InvariantCulture;
+			using (StreamWriter writer = new StreamWriter(path, false))
+			{
+				writer.WriteLine("STF");
+				writer.WriteLine("[Notes]");
+				writer.WriteLine(Notes);
+				writer.WriteLine("[Marks]");
+				foreach (STFMark mark in Marks)
+				{
+					writer.WriteLine("{0}\t{1}", mark.Type, mark.Milliseconds);
+				}
+				foreach (STFChannel channel in Channels)
+				{
+					writer.WriteLine("[Channel]");
+					writer.WriteLine("Name\t{0}", channel.Name);
+					writer.WriteLine("Rate\t{0}", (int)channel.Rate);
+					writer.WriteLine("Units\t{0}", channel.Units);
+					writer.WriteLine("Minimum\t{0}", channel.Minimum.ToString(inv));
+					writer.WriteLine("Maximum\t{0}", channel.Maximum.ToString(inv));
+					writer.WriteLine("Values\t{0}", string.Join("\t", channel.Values.Select(v => v.ToString(inv))));
+				}
+			}
+		}
+	}
+}

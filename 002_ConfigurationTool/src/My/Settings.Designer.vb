@@ -1,0 +1,62 @@
+Namespace My
+
+    ''' <summary>
+    ''' The user's settings from Settings.settings, saved when the program exits.
+    ''' </summary>
+    Partial Friend NotInheritable Class MySettings
+        Inherits Global.System.Configuration.ApplicationSettingsBase
+
+        Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings()), MySettings)
+
+        Public Shared ReadOnly Property [Default]() As MySettings
+            Get
+                Return defaultInstance
+            End Get
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property SavePath() As String
+            Get
+                Return CType(Me("SavePath"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("SavePath") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("ON")> _
+        Public Property LivePopulate() As String
+            Get
+                Return CType(Me("LivePopulate"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("LivePopulate") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("BLACK")> _
+        Public Property FacePlateColor() As String
+            Get
+                Return CType(Me("FacePlateColor"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("FacePlateColor") = value
+            End Set
+        End Property
+    End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleName()> _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.ConfigurationTool.My.MySettings
+            Get
+                Return Global.ConfigurationTool.My.MySettings.Default
+            End Get
+        End Property
+
+    End Module
+
+End Namespace
