@@ -97,9 +97,7 @@ Partial Public Class UCWidebandFailsafe
 
     Private Sub PiSetupTeeChart()
 
-        With TChart1
-            .Dock = DockStyle.Top
-        End With
+        ' No docking: PiHandleResize sizes the chart and sets the panels beside and below it.
         Me.TCMarkTips.MouseDelay = 150
         Me.TCMarkTips.Style = MarksStyles.XY
         ' The built-in drag tools stay inactive. Dragging is done by the mouse handlers below, so

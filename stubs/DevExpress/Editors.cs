@@ -65,8 +65,6 @@ namespace DevExpress.XtraEditors.Repository
 
 	public class RadioGroupItemCollection : List<RadioGroupItem>
 	{
-		internal event EventHandler Changed;
-		public new void AddRange(IEnumerable<RadioGroupItem> items) { base.AddRange(items); Changed?.Invoke(this, EventArgs.Empty); }
 	}
 
 	public class RepositoryItemRadioGroup : RepositoryItem
@@ -90,15 +88,20 @@ namespace DevExpress.XtraEditors
 		public AppearanceObject Appearance { get; } = new AppearanceObject();
 	}
 
-	/// <summary>A radio button for each item; EditValue is the selected item's value.</summary>
-	public class RadioGroup : Panel
+	/// <summary>
+	/// Radio items painted in a grid of rows about 22 pixels high; a click or an arrow key selects
+	/// one. EditValue is the selected item's value.
+	/// </summary>
+	public class RadioGroup : Control
 	{
+		private const int ROW_HEIGHT = 22;
 		private int _selectedIndex = -1;
-		private bool _updating;
 
 		public RadioGroup()
 		{
-			Properties.Items.Changed += (s, e) => Rebuild();
+			SetStyle(ControlStyles.SupportsTransparentBackColor | ControlStyles.ResizeRedraw | ControlStyles.Selectable, true);
+			DoubleBuffered = true;
+			BackColor = Color.Transparent;
 		}
 
 		public RepositoryItemRadioGroup Properties { get; } = new RepositoryItemRadioGroup();
@@ -112,9 +115,7 @@ namespace DevExpress.XtraEditors
 			{
 				if (value == _selectedIndex) return;
 				_selectedIndex = value;
-				_updating = true;
-				for (int i = 0; i < Controls.Count; i++) ((RadioButton)Controls[i]).Checked = i == value;
-				_updating = false;
+				Invalidate();
 				SelectedIndexChanged?.Invoke(this, EventArgs.Empty);
 			}
 		}
@@ -125,24 +126,51 @@ namespace DevExpress.XtraEditors
 			set { SelectedIndex = Properties.Items.FindIndex(i => Equals(i.Value, value)); }
 		}
 
-		private void Rebuild()
+		private Rectangle Cell(int index)
 		{
-			Controls.Clear();
-			int height = Math.Max(18, Height / Math.Max(1, Properties.Items.Count));
+			int count = Math.Max(1, Properties.Items.Count);
+			int rows = Math.Max(1, Math.Min(count, Height / ROW_HEIGHT));
+			int columns = (count + rows - 1) / rows;
+			int width = Width / columns, height = Height / rows;
+			return new Rectangle(index / rows * width, index % rows * height, width, height);
+		}
+
+		protected override void OnPaint(PaintEventArgs e)
+		{
+			base.OnPaint(e);
+			Font font = Properties.Appearance.Font ?? Font;
 			for (int i = 0; i < Properties.Items.Count; i++)
 			{
-				int index = i;
-				var button = new RadioButton { Text = Properties.Items[i].Description, Left = 4, Top = i * height, Width = Math.Max(40, Width - 8), Height = height, Anchor = AnchorStyles.Left | AnchorStyles.Top | AnchorStyles.Right };
-				button.CheckedChanged += (s, e) => { if (!_updating && button.Checked) SelectedIndex = index; };
-				Controls.Add(button);
+				Rectangle cell = Cell(i);
+				int size = 13, top = cell.Top + (cell.Height - size) / 2;
+				ControlPaint.DrawRadioButton(e.Graphics, cell.Left + 2, top, size, size, i == _selectedIndex ? ButtonState.Checked : ButtonState.Normal);
+				using (Brush brush = new SolidBrush(Enabled ? ForeColor : SystemColors.GrayText))
+				{
+					e.Graphics.DrawString(Properties.Items[i].Description, font, brush, cell.Left + size + 5, cell.Top + (cell.Height - font.Height) / 2);
+				}
 			}
 		}
 
-		protected override void OnResize(EventArgs e)
+		protected override void OnMouseDown(MouseEventArgs e)
 		{
-			base.OnResize(e);
-			int height = Math.Max(18, Height / Math.Max(1, Controls.Count));
-			for (int i = 0; i < Controls.Count; i++) Controls[i].SetBounds(4, i * height, Math.Max(40, Width - 8), height);
+			base.OnMouseDown(e);
+			Focus();
+			for (int i = 0; i < Properties.Items.Count; i++)
+			{
+				if (Cell(i).Contains(e.Location)) SelectedIndex = i;
+			}
+		}
+
+		protected override bool IsInputKey(Keys keyData)
+		{
+			return keyData == Keys.Up || keyData == Keys.Down || base.IsInputKey(keyData);
+		}
+
+		protected override void OnKeyDown(KeyEventArgs e)
+		{
+			base.OnKeyDown(e);
+			if (e.KeyCode == Keys.Down && _selectedIndex < Properties.Items.Count - 1) SelectedIndex = _selectedIndex + 1;
+			if (e.KeyCode == Keys.Up && _selectedIndex > 0) SelectedIndex = _selectedIndex - 1;
 		}
 	}
 

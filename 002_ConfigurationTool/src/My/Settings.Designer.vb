@@ -46,6 +46,16 @@ Namespace My
                 Me("FacePlateColor") = value
             End Set
         End Property
+
+        ''' <summary>
+        ''' Mono writes a setting that still holds its default as an empty value, which reads back
+        ''' as neither default. Assigning each its own value has it written as it is.
+        ''' </summary>
+        Private Sub MySettings_SettingsSaving(ByVal sender As Object, ByVal e As Global.System.ComponentModel.CancelEventArgs) Handles Me.SettingsSaving
+            For Each setting As Global.System.Configuration.SettingsProperty In Me.Properties
+                Me(setting.Name) = Me(setting.Name)
+            Next
+        End Sub
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleName()> _
