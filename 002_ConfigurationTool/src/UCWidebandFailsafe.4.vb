@@ -442,7 +442,9 @@ Partial Public Class UCWidebandFailsafe
             ' A stored value outside the control's Minimum..Maximum throws. The catch then shows
             ' the message, the controls below keep their old values, and the save timer stays off.
             nudGuardTime.Value = m_WidebandFailsafe.DeviceConfigurationData.GuardTime
-            nudAlarmResetTime.Value = m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime
+            ' 99 stands for a disabled reset, which no spinner value can hold.
+            If m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime <> CWidebandFailsafe.ALARMRESETDISABLEVALUE Then nudAlarmResetTime.Value = m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime
+            chkDisableReset.Checked = (m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime = CWidebandFailsafe.ALARMRESETDISABLEVALUE)
 
             If m_WidebandFailsafe.DeviceConfigurationData.LSInvert = ePolarity.OutputWhenStatusIsLow Then
                 cboLSAlarmOn.SelectedIndex = 0

@@ -54,7 +54,6 @@ namespace WidebandFailsafeDevice
 				return 2;
 			}
 			Console.WriteLine("Wideband failsafe stand-in (vendor 9297, product 7680, firmware 2.2): not the real device.");
-			Console.WriteLine("Listening on 127.0.0.1:" + port + "; start the tool with GALRILOR_HID_STANDIN=127.0.0.1:" + port + ".");
 			new Device().Run(port);
 			return 0;
 		}
@@ -105,6 +104,7 @@ namespace WidebandFailsafeDevice
 		{
 			TcpListener listener = new TcpListener(IPAddress.Loopback, port);
 			listener.Start();
+			Console.WriteLine("Listening on 127.0.0.1:" + port + "; start the tool with GALRILOR_HID_STANDIN=127.0.0.1:" + port + ".");
 			new Thread(LogLoop) { IsBackground = true }.Start();
 			while (true)
 			{

@@ -48,11 +48,14 @@ namespace GALRILOR.Emerald4
 
 		public string Units { get; private set; }
 
-		public double Minimum { get; private set; }
+		public string Minimum { get; private set; }
 
-		public double Maximum { get; private set; }
+		public string Maximum { get; private set; }
 
-		public double[] Values { get; private set; }
+		/// <summary>
+		/// Each value as the invariant text of its own type, so a Single reads as it was logged.
+		/// </summary>
+		public string[] Values { get; private set; }
 
 		/// <summary>
 		/// In AutoMinAutoMax mode the range is taken from the data; min and max stand only for
@@ -60,16 +63,17 @@ namespace GALRILOR.Emerald4
 		/// </summary>
 		public static STFChannel Create<T>(string name, STFLoggingRates rate, string units, T[] data, STFMinMaxMode minMaxMode, double min, double max) where T : IConvertible
 		{
-			double[] values = data.Select(v => v.ToDouble(CultureInfo.InvariantCulture)).ToArray();
-			bool auto = minMaxMode == STFMinMaxMode.AutoMinAutoMax && values.Length > 0;
+			CultureInfo inv = CultureInfo.InvariantCulture;
+			double[] numbers = data.Select(v => v.ToDouble(inv)).ToArray();
+			bool auto = minMaxMode == STFMinMaxMode.AutoMinAutoMax && numbers.Length > 0;
 			return new STFChannel
 			{
 				Name = name,
 				Rate = rate,
 				Units = units,
-				Values = values,
-				Minimum = auto ? values.Min() : min,
-				Maximum = auto ? values.Max() : max
+				Values = data.Select(v => v.ToString(inv)).ToArray(),
+				Minimum = auto ? data[Array.IndexOf(numbers, numbers.Min())].ToString(inv) : min.ToString(inv),
+				Maximum = auto ? data[Array.IndexOf(numbers, numbers.Max())].ToString(inv) : max.ToString(inv)
 			};
 		}
 	}
@@ -94,7 +98,6 @@ namespace GALRILOR.Emerald4
 
 		public void WriteToFile(string path)
 		{
-			CultureInfo inv = CultureInfo.InvariantCulture;
 			using (StreamWriter writer = new StreamWriter(path, false))
 			{
 				writer.WriteLine("STF");
@@ -111,9 +114,9 @@ namespace GALRILOR.Emerald4
 					writer.WriteLine("Name\t{0}", channel.Name);
 					writer.WriteLine("Rate\t{0}", (int)channel.Rate);
 					writer.WriteLine("Units\t{0}", channel.Units);
-					writer.WriteLine("Minimum\t{0}", channel.Minimum.ToString(inv));
-					writer.WriteLine("Maximum\t{0}", channel.Maximum.ToString(inv));
-					writer.WriteLine("Values\t{0}", string.Join("\t", channel.Values.Select(v => v.ToString(inv))));
+					writer.WriteLine("Minimum\t{0}", channel.Minimum);
+					writer.WriteLine("Maximum\t{0}", channel.Maximum);
+					writer.WriteLine("Values\t{0}", string.Join("\t", channel.Values));
 				}
 			}
 		}

@@ -1,0 +1,137 @@
+Imports System.Diagnostics
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+
+' The tests share the stand-in's environment variable and the UI thread's message queue.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the device stand-in on a free port, points GALRILOR_HID_STANDIN at it and keeps the lines
+''' it prints.
+''' </summary>
+Friend NotInheritable Class StandIn
+    Implements IDisposable
+
+    Private ReadOnly m_Process As Process
+    Private ReadOnly m_Lines As New List(Of String)
+
+    Public Sub New()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        listener.Stop()
+
+        Dim exe As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WidebandFailsafeDevice.exe")
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ " & port)
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        m_Process = Process.Start(info)
+        AddHandler m_Process.OutputDataReceived, Sub(sender, e)
+                                                      If e.Data IsNot Nothing Then SyncLock m_Lines : m_Lines.Add(e.Data) : End SyncLock
+                                                  End Sub
+        m_Process.BeginOutputReadLine()
+        Environment.SetEnvironmentVariable("GALRILOR_HID_STANDIN", "127.0.0.1:" & port)
+        WaitFor(Function() Saw("Listening"), "the stand-in to listen")
+    End Sub
+
+    ''' <summary>True once the stand-in has printed a line starting with the text.</summary>
+    Public Function Saw(ByVal start As String) As Boolean
+        SyncLock m_Lines
+            Return m_Lines.Any(Function(line) line.StartsWith(start))
+        End SyncLock
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not m_Process.HasExited Then m_Process.Kill()
+        m_Process.WaitForExit()
+        Environment.SetEnvironmentVariable("GALRILOR_HID_STANDIN", Nothing)
+    End Sub
+End Class
+
+Friend Module UI
+
+    ''' <summary>Pumps this thread's messages until the condition holds; fails after 20 s.</summary>
+    Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        Do Until condition()
+            If watch.Elapsed.TotalSeconds > 20 Then Throw New TimeoutException("Waited for " & what)
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Answers every message box that opens while it lives with the given result, and keeps each
+    ''' box's text in Texts. A file dialog gets FileName typed in and is confirmed, or is cancelled
+    ''' when FileName is Nothing.
+    ''' </summary>
+    Friend NotInheritable Class DialogAnswerer
+        Implements IDisposable
+
+        Public ReadOnly Texts As New List(Of String)
+        Public FileName As String
+        Private ReadOnly m_Result As DialogResult
+        Private WithEvents m_Timer As New Timer With {.Interval = 100, .Enabled = True}
+
+        Public Sub New(ByVal result As DialogResult)
+            m_Result = result
+        End Sub
+
+        Private Sub m_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_Timer.Tick
+            For Each form As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If form.GetType().Name = "MessageBoxForm" Then
+                    Dim field As FieldInfo = form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Texts.Add(CStr(field.GetValue(form)))
+                    form.DialogResult = m_Result
+                ElseIf form.Modal AndAlso form.Controls.OfType(Of ComboBox)().Any(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown) Then
+                    PiAnswerFileDialog(form)
+                End If
+            Next
+        End Sub
+
+        Private Sub PiAnswerFileDialog(ByVal form As Form)
+            If FileName Is Nothing Then
+                form.DialogResult = DialogResult.Cancel
+                Return
+            End If
+            Dim controls As List(Of Control) = PiAll(form)
+            controls.OfType(Of ComboBox)().First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+            controls.OfType(Of Button)().First(Function(button) button.Text.Replace("&", "") = "Save").PerformClick()
+            FileName = Nothing
+        End Sub
+
+        Private Shared Function PiAll(ByVal parent As Control) As List(Of Control)
+            Dim all As New List(Of Control)
+            For Each child As Control In parent.Controls
+                all.Add(child)
+                all.AddRange(PiAll(child))
+            Next
+            Return all
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            m_Timer.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Opens the main window as the program does and waits until its faceplate shows the device
+    ''' connected with its configuration read.
+    ''' </summary>
+    Public Function OpenProgram() As frmConfigurationTool
+        Dim main As New frmConfigurationTool
+        main.Show()
+        WaitFor(Function() main.tslblCurrentDevice.Text.Contains("v2.2"), "the device to connect")
+        Return main
+    End Function
+
+    Public Function Faceplate(ByVal main As frmConfigurationTool) As UCWidebandFailsafe
+        Return CType(main.panelMDI.Controls(0), UCWidebandFailsafe)
+    End Function
+
+    ''' <summary>Ends the program as File, Exit does.</summary>
+    Public Sub CloseProgram(ByVal main As frmConfigurationTool)
+        If Not main.IsDisposed Then main.ExitToolStripMenuItem.PerformClick()
+    End Sub
+End Module
