@@ -186,7 +186,7 @@ Partial Public Class UCWidebandFailsafe
 
     ''' <summary>
     ''' Places each breakpoint's limits the offset percentages away from the mean of the points
-    ''' plotted within half a breakpoint spacing, inside the axis. A breakpoint with no points near
+    ''' shown within half a breakpoint spacing, inside the axis. A breakpoint with no points near
     ''' keeps its limits.
     ''' </summary>
     Private Sub PiCalculateLimitLines()
@@ -196,7 +196,8 @@ Partial Public Class UCWidebandFailsafe
                 Dim Sum As Double = 0
                 Dim Count As Integer = 0
                 For p As Integer = 0 To TCAFRPoints.Count - 1
-                    If Math.Abs(TCAFRPoints.XValues(p) - localBreakPoints(i)) <= Spacing / 2 Then
+                    If Math.Abs(TCAFRPoints.XValues(p) - localBreakPoints(i)) <= Spacing / 2 AndAlso
+                       TCAFRPoints.YValues(p) >= TChart1.Axes.Left.Minimum AndAlso TCAFRPoints.YValues(p) <= TChart1.Axes.Left.Maximum Then
                         Sum += TCAFRPoints.YValues(p)
                         Count += 1
                     End If

@@ -27,6 +27,18 @@ Partial Public Class UCWidebandFailsafe
 
 #End Region 'Controls
 
+    'UserControl overrides dispose to clean up the component list, its timers among them.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
 #Region "Other Declarations"
 
     Private m_strDragPointText As String

@@ -37,8 +37,13 @@ Friend NotInheritable Class StandIn
 
     ''' <summary>True once the stand-in has printed a line starting with the text.</summary>
     Public Function Saw(ByVal start As String) As Boolean
+        Return Count(start) > 0
+    End Function
+
+    ''' <summary>How many of the stand-in's lines start with the text.</summary>
+    Public Function Count(ByVal start As String) As Integer
         SyncLock m_Lines
-            Return m_Lines.Any(Function(line) line.StartsWith(start))
+            Return m_Lines.Where(Function(line) line.StartsWith(start)).Count()
         End SyncLock
     End Function
 
@@ -51,12 +56,18 @@ End Class
 
 Friend Module UI
 
+    ''' <summary>Pumps this thread's messages for the time given.</summary>
+    Public Sub Pump(ByVal milliseconds As Integer)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        WaitFor(Function() watch.ElapsedMilliseconds >= milliseconds, "the time to pass")
+    End Sub
+
     ''' <summary>Pumps this thread's messages until the condition holds; fails after 20 s.</summary>
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String)
         Dim watch As Stopwatch = Stopwatch.StartNew()
         Do Until condition()
             If watch.Elapsed.TotalSeconds > 20 Then Throw New TimeoutException("Waited for " & what)
-            Application.DoEvents()
+            AsUser(AddressOf Application.DoEvents)
             Threading.Thread.Sleep(10)
         Loop
     End Sub
@@ -72,6 +83,7 @@ Friend Module UI
         Public ReadOnly Texts As New List(Of String)
         Public FileName As String
         Private ReadOnly m_Result As DialogResult
+        Private ReadOnly m_Answered As New HashSet(Of Form)
         Private WithEvents m_Timer As New Timer With {.Interval = 100, .Enabled = True}
 
         Public Sub New(ByVal result As DialogResult)
@@ -80,12 +92,19 @@ Friend Module UI
 
         Private Sub m_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_Timer.Tick
             For Each form As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If form.IsDisposed OrElse m_Answered.Contains(form) Then Continue For
                 If form.GetType().Name = "MessageBoxForm" Then
+                    m_Answered.Add(form)
                     Dim field As FieldInfo = form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Texts.Add(CStr(field.GetValue(form)))
                     form.DialogResult = m_Result
-                ElseIf form.Modal AndAlso form.Controls.OfType(Of ComboBox)().Any(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown) Then
+                ElseIf form.Modal AndAlso PiAll(form).OfType(Of ComboBox)().Any(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown) Then
+                    m_Answered.Add(form)
                     PiAnswerFileDialog(form)
+                ElseIf form.Modal AndAlso Not TypeOf form Is frmSelectDevice Then
+                    m_Answered.Add(form)
+                    Texts.Add(String.Join(vbLf, PiAll(form).OfType(Of Label)().Select(Function(label) label.Text)))
+                    form.Close()
                 End If
             Next
         End Sub
@@ -116,11 +135,48 @@ Friend Module UI
     End Class
 
     ''' <summary>
+    ''' What the UI thread's handlers threw, which the program's application framework catches.
+    ''' </summary>
+    Private ReadOnly m_Failures As New List(Of Exception)
+
+    ''' <summary>
+    ''' Under Mono a NumericUpDown keeps its text box out of Controls, so the faceplate's
+    ''' HideCaret(nud….Controls(1).Handle) throws after its handler's work is done.
+    ''' </summary>
+    Private Function PiIsCaretFailure(ByVal failure As Exception) As Boolean
+        Return TypeOf failure Is ArgumentOutOfRangeException AndAlso failure.Message.StartsWith("ControlCollection does not have that many controls") AndAlso
+            (failure.StackTrace.Contains("tmrSlowRefresh_Tick") OrElse failure.StackTrace.Contains("_ValueChanged"))
+    End Function
+
+    Public Function NewProgram() As frmConfigurationTool
+        RemoveHandler Application.ThreadException, AddressOf PiRecordFailure
+        AddHandler Application.ThreadException, AddressOf PiRecordFailure
+        m_Failures.Clear()
+        Return New frmConfigurationTool
+    End Function
+
+    ''' <summary>
+    ''' Runs what a user's action or the message loop runs, keeping what a handler throws as the
+    ''' program's application framework does.
+    ''' </summary>
+    Public Sub AsUser(ByVal action As Action)
+        Try
+            action()
+        Catch failure As Exception
+            m_Failures.Add(failure)
+        End Try
+    End Sub
+
+    Private Sub PiRecordFailure(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        m_Failures.Add(e.Exception)
+    End Sub
+
+    ''' <summary>
     ''' Opens the main window as the program does and waits until its faceplate shows the device
     ''' connected with its configuration read.
     ''' </summary>
     Public Function OpenProgram() As frmConfigurationTool
-        Dim main As New frmConfigurationTool
+        Dim main As frmConfigurationTool = NewProgram()
         main.Show()
         WaitFor(Function() main.tslblCurrentDevice.Text.Contains("v2.2"), "the device to connect")
         Return main
@@ -130,8 +186,12 @@ Friend Module UI
         Return CType(main.panelMDI.Controls(0), UCWidebandFailsafe)
     End Function
 
-    ''' <summary>Ends the program as File, Exit does.</summary>
+    ''' <summary>
+    ''' Ends the program as File, Exit does; fails if a handler threw anything but the caret failure.
+    ''' </summary>
     Public Sub CloseProgram(ByVal main As frmConfigurationTool)
         If Not main.IsDisposed Then main.ExitToolStripMenuItem.PerformClick()
+        Dim unexpected As Exception = m_Failures.FirstOrDefault(Function(failure) Not PiIsCaretFailure(failure))
+        If unexpected IsNot Nothing Then Throw New Exception("A handler threw", unexpected)
     End Sub
 End Module
