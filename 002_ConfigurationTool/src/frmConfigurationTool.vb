@@ -133,7 +133,12 @@ Public Class frmConfigurationTool
         frmShowAbout = Nothing
     End Sub
     Private Sub CheckForUpdatesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForUpdatesToolStripMenuItem.Click
-        System.Diagnostics.Process.Start("http://www.failsafe-vendor.example/")
+        ' Mono's shell execute opens no URL, so away from Windows the desktop's opener takes it.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            System.Diagnostics.Process.Start("http://www.failsafe-vendor.example/")
+        Else
+            System.Diagnostics.Process.Start("xdg-open", "http://www.failsafe-vendor.example/")
+        End If
     End Sub
 #End Region
 
@@ -256,19 +261,20 @@ Public Class frmConfigurationTool
 #End Region
 
     ''' <summary>
-    ''' Order matters: the device is disconnected and the worker cancelled before the faceplate and
+    ''' Order matters: the worker is cancelled and the device disconnected before the faceplate and
     ''' form are disposed, because the worker loop uses m_CommsManager on every pass.
     ''' </summary>
     Private Sub PiShutdownAll()
 
         ' Stop the comms BG thread from checking for new devices
-        m_CommsManager.ActiveDevice.Disconnect()
         m_CommsBackgroundWorker.CancelAsync()
         ' 150 ms spans about three of the worker's 50 ms passes, so the loop can see
         ' CancellationPending before the worker is disposed.
         System.Threading.Thread.Sleep(150)
         m_CommsBackgroundWorker.Dispose()
         m_CommsBackgroundWorker = Nothing
+        ' Only now, so that the worker's loop cannot connect the device again.
+        m_CommsManager.ActiveDevice.Disconnect()
 
         'Shut down the UserControl faceplates (m_UCActiveDevice)
         m_UCActiveDevice.Dispose()

@@ -219,13 +219,23 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub ShowsTheAboutBoxAndExits()
+    Public Sub ShowsTheAboutBoxChecksForUpdatesAndExits()
         Using device As New StandIn()
             Dim main As frmConfigurationTool = OpenProgram()
             Using answers As New DialogAnswerer(DialogResult.OK)
                 AsUser(AddressOf main.AboutToolStripMenuItem.PerformClick)
                 Assert.Equal("Wideband Failsafe Configuration Tool" & vbLf & "Version 2.2.0.0" & vbLf & "GALRILOR", String.Join(vbLf, answers.Texts.Single().Split(CChar(vbLf)).Take(3)))
             End Using
+
+            ' The desktop's opener hands the vendor's page to $BROWSER, here a script that notes it.
+            Dim opened As String = IO.Path.Combine(IO.Path.GetTempPath(), "opened.txt")
+            Dim browser As String = IO.Path.Combine(IO.Path.GetTempPath(), "browser.sh")
+            IO.File.Delete(opened)
+            IO.File.WriteAllText(browser, "#!/bin/sh" & vbLf & "echo ""$1"" > " & opened & vbLf)
+            Diagnostics.Process.Start("chmod", "+x " & browser).WaitForExit()
+            Environment.SetEnvironmentVariable("BROWSER", browser)
+            main.CheckForUpdatesToolStripMenuItem.PerformClick()
+            WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllText(opened).Trim() = "http://www.failsafe-vendor.example/", "the vendor's page")
 
             CloseProgram(main)
             Assert.True(main.IsDisposed)
