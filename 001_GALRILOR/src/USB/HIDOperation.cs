@@ -300,7 +300,8 @@ namespace GALRILOR.USB
 			}
 			catch (Exception ex) when (ex is IOException || ex is ObjectDisposedException || ex is SocketException)
 			{
-				if (Get(pDevice) == device)
+				// A link that ends as the program exits is no removal to report.
+				if (Get(pDevice) == device && !Environment.HasShutdownStarted)
 				{
 					callback(null);
 				}
