@@ -139,15 +139,7 @@ Friend Module UI
     ''' </summary>
     Private ReadOnly m_Failures As New List(Of Exception)
 
-    ''' <summary>
-    ''' Under Mono a NumericUpDown keeps its text box out of Controls, so the faceplate's
-    ''' HideCaret(nud….Controls(1).Handle) throws after its handler's work is done.
-    ''' </summary>
-    Private Function PiIsCaretFailure(ByVal failure As Exception) As Boolean
-        Return TypeOf failure Is ArgumentOutOfRangeException AndAlso failure.Message.StartsWith("ControlCollection does not have that many controls") AndAlso
-            (failure.StackTrace.Contains("tmrSlowRefresh_Tick") OrElse failure.StackTrace.Contains("_ValueChanged"))
-    End Function
-
+    ''' <summary>A new main window, whose handlers' failures are kept from here on.</summary>
     Public Function NewProgram() As frmConfigurationTool
         RemoveHandler Application.ThreadException, AddressOf PiRecordFailure
         AddHandler Application.ThreadException, AddressOf PiRecordFailure
@@ -187,11 +179,11 @@ Friend Module UI
     End Function
 
     ''' <summary>
-    ''' Ends the program as File, Exit does; fails if a handler threw anything but the caret failure.
+    ''' Ends the program as File, Exit does; fails if any of its handlers threw.
     ''' </summary>
     Public Sub CloseProgram(ByVal main As frmConfigurationTool)
         If Not main.IsDisposed Then main.ExitToolStripMenuItem.PerformClick()
-        Dim unexpected As Exception = m_Failures.FirstOrDefault(Function(failure) Not PiIsCaretFailure(failure))
+        Dim unexpected As Exception = m_Failures.FirstOrDefault()
         If unexpected IsNot Nothing Then Throw New Exception("A handler threw", unexpected)
     End Sub
 End Module
