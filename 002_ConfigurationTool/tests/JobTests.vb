@@ -81,6 +81,15 @@ Public Class JobTests
                 Assert.Equal(650D, faceplate.nudGuardTime.Value)
                 Assert.Empty(answers.Texts)
             End Using
+
+            ' Firmware older than v2.2 is told to update.
+            Failsafe(main).DeviceConfigurationData.MinorVersion = 1
+            WaitFor(Function() device.Saw("DeviceConfigurationData: stored firmware 2.1"), "the older firmware")
+            Using answers As New DialogAnswerer(DialogResult.OK)
+                CType(faceplate, IUCDevice).DownloadConfiguration()
+                WaitFor(Function() answers.Texts.Any(Function(text) text.StartsWith("You must immediately update to firmware version v2.2")), "the update warning")
+            End Using
+            Assert.Equal("Wideband Failsafe Device - Firmware : v2.1", main.tslblCurrentDevice.Text)
         End Sub)
     End Sub
 
@@ -97,6 +106,10 @@ Public Class JobTests
             Assert.Equal(16.2, faceplate.TCUpperLimitLine.YValues(0), 4)
             Assert.Equal(11.3, faceplate.TCLowerLimitLine.YValues(0), 4)
             WaitFor(Function() device.Saw("DeviceConfigurationData: stored firmware 2.2, guard 500 ms, reset 5 s, LS invert 0, pulses 2, pressure mode 0, AFR mode 0, limits at 0 11.30 to 16.20"), "the moved points")
+            ' The first segment's upper line runs from 16.2 at -8 to the device's 15.75 at -4.
+            Dim config As CWidebandFailsafe.sDeviceConfigurationData = Failsafe(main).DeviceConfigurationData
+            Assert.Equal(-0.1125, config.UpperLimitSlope(0), 4)
+            Assert.Equal(15.3, config.UpperLimitIntercept(0), 4)
 
             ' Auto scale fits the left axis to the lines, with no points plotted.
             faceplate.cmdClearPoints.PerformClick()
