@@ -217,6 +217,7 @@ namespace Steema.TeeChart
 			Graphics g = e.Graphics;
 			g.Clear(Panel.Brush.Color);
 			Rectangle r = ChartRect;
+			g.DrawRectangle(Pens.Gray, r);
 			DrawAxis(g, Axes.Bottom, true, r);
 			DrawAxis(g, Axes.Left, false, r);
 			g.SetClip(r);
@@ -239,7 +240,6 @@ namespace Steema.TeeChart
 			using (var text = new SolidBrush(axis.Labels.Font.Brush.Color))
 			using (var grid = new Pen(axis.Grid.Color) { DashStyle = axis.Grid.Style })
 			{
-				g.DrawRectangle(Pens.Gray, r);
 				double inc = axis.Increment > 0 ? axis.Increment : (axis.Maximum - axis.Minimum) / 10;
 				if (inc <= 0) return;
 				for (double v = Math.Ceiling(axis.Minimum / inc - 1e-9) * inc; v <= axis.Maximum + inc * 1e-6; v += inc)
