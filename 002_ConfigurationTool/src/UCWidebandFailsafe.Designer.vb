@@ -632,7 +632,7 @@ Partial Class UCWidebandFailsafe
         Me.cmdResetGraph.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdResetGraph.Location = New System.Drawing.Point(6, 82)
         Me.cmdResetGraph.Name = "cmdResetGraph"
-        Me.cmdResetGraph.Size = New System.Drawing.Size(121, 23)
+        Me.cmdResetGraph.Size = New System.Drawing.Size(121, 25)
         Me.cmdResetGraph.TabIndex = 50
         Me.cmdResetGraph.Text = "Reset Limits"
         Me.cmdResetGraph.UseVisualStyleBackColor = True
@@ -654,7 +654,7 @@ Partial Class UCWidebandFailsafe
         Me.cmdRecalculate.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdRecalculate.Location = New System.Drawing.Point(6, 42)
         Me.cmdRecalculate.Name = "cmdRecalculate"
-        Me.cmdRecalculate.Size = New System.Drawing.Size(121, 23)
+        Me.cmdRecalculate.Size = New System.Drawing.Size(121, 25)
         Me.cmdRecalculate.TabIndex = 1
         Me.cmdRecalculate.Text = "Auto Set Limits"
         Me.cmdRecalculate.UseVisualStyleBackColor = True
