@@ -224,7 +224,10 @@ namespace WidebandFailsafeDevice
 					Console.WriteLine(id + ": log emptied");
 					break;
 				case MessageID.AlarmTestRequest:
-					lock (_lock) RaiseAlarm(4, ALARM_TEST_SECONDS);
+					double psig, lambda;
+					ushort rpm;
+					Sample(out psig, out lambda, out rpm);
+					lock (_lock) RaiseAlarm(4, ALARM_TEST_SECONDS, psig, lambda * 14.7, rpm);
 					Console.WriteLine(id + ": alarm for " + ALARM_TEST_SECONDS + " s");
 					break;
 				case MessageID.EnterBootloaderRequest:
@@ -393,25 +396,19 @@ namespace WidebandFailsafeDevice
 			if (_outOfLimitSince < 0) _outOfLimitSince = now;
 			if ((now - _outOfLimitSince) * 1000 >= BitConverter.ToUInt16(_config, GUARD_TIME))
 			{
-				_alarmPressure = Raw(psig);
-				_alarmAFR = (float)value;
-				_alarmRPM = rpm;
 				int reset = _config[RESET_TIME];
-				RaiseAlarm(source, reset == RESET_DISABLED ? double.MaxValue : reset);
+				RaiseAlarm(source, reset == RESET_DISABLED ? double.MaxValue : reset, psig, value, rpm);
 			}
 		}
 
-		private void RaiseAlarm(byte source, double seconds)
+		/// <summary>
+		/// Raises the alarm for the time given, keeping the reading that raised it.
+		/// </summary>
+		private void RaiseAlarm(byte source, double seconds, double psig, double afr, ushort rpm)
 		{
-			double psig, lambda;
-			ushort rpm;
-			if (source == 4)
-			{
-				Sample(out psig, out lambda, out rpm);
-				_alarmPressure = Raw(psig);
-				_alarmAFR = (float)(lambda * 14.7);
-				_alarmRPM = rpm;
-			}
+			_alarmPressure = Raw(psig);
+			_alarmAFR = (float)afr;
+			_alarmRPM = rpm;
 			_alarmSource = source;
 			_alarmUntil = _clock.Elapsed.TotalSeconds + seconds;
 		}
