@@ -158,6 +158,10 @@ Public Class CCommsManager
                         End If
                     Next
             End Select
+            m_frmSelectDevice.Dispose()
+        Else
+            ' Without the dialog the given device, or else the first in the list, is the active one.
+            m_ActiveDevice = If(Device, m_DeviceList(0))
         End If
     End Sub
 

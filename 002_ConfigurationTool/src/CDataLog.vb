@@ -256,8 +256,8 @@ Public Class CDataLog
         Try
             ' Each record is four little-endian UInt16 values. Only Pressure, Lambda and the two
             ' flag words are read from the file. The loop ends only through an exception, normally
-            ' at end of file, and a trailing partial record is dropped. Any other read error ends
-            ' here with the same message.
+            ' at end of file, and a trailing partial record is dropped. Any other read error goes
+            ' to the caller; the file is closed either way.
             Do
                 PP.Pressure = BR.ReadUInt16()
                 PP.Lambda = BR.ReadUInt16()
@@ -266,9 +266,11 @@ Public Class CDataLog
 
                 Me.Add(PP, Calibration)
             Loop
-        Catch ex As Exception
+        Catch ex As EndOfStreamException
             MsgBox("end of file")
             Exit Sub
+        Finally
+            BR.Close()
         End Try
     End Sub
 
@@ -365,26 +367,26 @@ Public Class CDataLog
                 I += 1
             Next
 
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Engine Speed", STFLoggingRates.Hz200, "angular_speed:rpm", RevPerMin, STFMinMaxMode.AutoMinAutoMax, 0, 8000))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Manifold Pressure", STFLoggingRates.Hz200, "pressure:psi", Pressures_PSIg_Array, STFMinMaxMode.AutoMinAutoMax, -12, 30))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("AFR", STFLoggingRates.Hz200, "afr:AFR Gasoline", Lambda_Array, STFMinMaxMode.AutoMinAutoMax, 8, 18))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("AFR Upper Limit", STFLoggingRates.Hz200, "afr:AFR Gasoline", AlarmThreshold_UpperLimit_Array, STFMinMaxMode.AutoMinAutoMax, 8, 18))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("AFR Lower Limit", STFLoggingRates.Hz200, "afr:AFR Gasoline", AlarmThreshold_LowerLimit_Array, STFMinMaxMode.AutoMinAutoMax, 8, 18))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Delay Counter", STFLoggingRates.Hz200, "time:ms", AlarmDelayTimer_Array, STFMinMaxMode.AutoMinAutoMax, 0, 1000))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Delay Limit", STFLoggingRates.Hz200, "time:ms", AlarmDelayTime_Array, STFMinMaxMode.AutoMinAutoMax, 0, 1000))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Reset Counter", STFLoggingRates.Hz200, "time:ms", ResetTimer_Array, STFMinMaxMode.AutoMinAutoMax, 0, 10000)) ' 0 - 10,000
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Reset Limit", STFLoggingRates.Hz200, "time:ms", AlarmResetTime_Array, STFMinMaxMode.AutoMinAutoMax, 0, 10000)) ' 0 - 10,000
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Calibration Changed", STFLoggingRates.Hz200, String.Empty, StrCalibrationChanged, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Status", STFLoggingRates.Hz200, String.Empty, StrAlarmCurrentFlag, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Source", STFLoggingRates.Hz200, String.Empty, StrAlarmSource, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Ready", STFLoggingRates.Hz200, String.Empty, UEGO_Ready, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Low Voltage Error", STFLoggingRates.Hz200, String.Empty, UEGO_UnderVoltage_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Controller Error", STFLoggingRates.Hz200, String.Empty, UEGO_Controller_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heating Up", STFLoggingRates.Hz200, String.Empty, UEGO_HeatingUp, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Open Error", STFLoggingRates.Hz200, String.Empty, UEGO_Heater_OpenError, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Timeout", STFLoggingRates.Hz200, String.Empty, UEGO_Heater_Timeout_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Shorted", STFLoggingRates.Hz200, String.Empty, UEGO_Heater_Shorted_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Overheat", STFLoggingRates.Hz200, String.Empty, UEGO_Heater_OverHeat_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Engine Speed", STFLoggingRates.Hz20, "angular_speed:rpm", RevPerMin, STFMinMaxMode.AutoMinAutoMax, 0, 8000))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Manifold Pressure", STFLoggingRates.Hz20, "pressure:psi", Pressures_PSIg_Array, STFMinMaxMode.AutoMinAutoMax, -12, 30))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("AFR", STFLoggingRates.Hz20, "afr:AFR Gasoline", Lambda_Array, STFMinMaxMode.AutoMinAutoMax, 8, 18))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("AFR Upper Limit", STFLoggingRates.Hz20, "afr:AFR Gasoline", AlarmThreshold_UpperLimit_Array, STFMinMaxMode.AutoMinAutoMax, 8, 18))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("AFR Lower Limit", STFLoggingRates.Hz20, "afr:AFR Gasoline", AlarmThreshold_LowerLimit_Array, STFMinMaxMode.AutoMinAutoMax, 8, 18))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Delay Counter", STFLoggingRates.Hz20, "time:ms", AlarmDelayTimer_Array, STFMinMaxMode.AutoMinAutoMax, 0, 1000))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Delay Limit", STFLoggingRates.Hz20, "time:ms", AlarmDelayTime_Array, STFMinMaxMode.AutoMinAutoMax, 0, 1000))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Reset Counter", STFLoggingRates.Hz20, "time:ms", ResetTimer_Array, STFMinMaxMode.AutoMinAutoMax, 0, 10000)) ' 0 - 10,000
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Reset Limit", STFLoggingRates.Hz20, "time:ms", AlarmResetTime_Array, STFMinMaxMode.AutoMinAutoMax, 0, 10000)) ' 0 - 10,000
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Calibration Changed", STFLoggingRates.Hz20, String.Empty, StrCalibrationChanged, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Status", STFLoggingRates.Hz20, String.Empty, StrAlarmCurrentFlag, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Source", STFLoggingRates.Hz20, String.Empty, StrAlarmSource, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Ready", STFLoggingRates.Hz20, String.Empty, UEGO_Ready, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Low Voltage Error", STFLoggingRates.Hz20, String.Empty, UEGO_UnderVoltage_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Controller Error", STFLoggingRates.Hz20, String.Empty, UEGO_Controller_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heating Up", STFLoggingRates.Hz20, String.Empty, UEGO_HeatingUp, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Open Error", STFLoggingRates.Hz20, String.Empty, UEGO_Heater_OpenError, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Timeout", STFLoggingRates.Hz20, String.Empty, UEGO_Heater_Timeout_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Shorted", STFLoggingRates.Hz20, String.Empty, UEGO_Heater_Shorted_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Heater Overheat", STFLoggingRates.Hz20, String.Empty, UEGO_Heater_OverHeat_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
 
             ' These codes must stay in step with eAlarmSource.
             Notes = "Alarm Source:" & vbCrLf & _
@@ -412,23 +414,23 @@ Public Class CDataLog
     Public Function ToCSV(ByVal FilePath As String) As Boolean
         Try
             Dim FS As New IO.FileStream(FilePath, IO.FileMode.Create, IO.FileAccess.Write)
-            Dim SW As New IO.StreamWriter(FS)
-            Dim DP As m_DataPoint
-            Dim ElapsedTime As Single
+            Using SW As New IO.StreamWriter(FS)
+                Dim DP As m_DataPoint
+                Dim ElapsedTime As Single
 
-            SW.WriteLine("Time (s),Pressure (inHg/PSIg),Lower Limit (Lambda),Lambda,Upper Limit (Lambda),Alarm Status,Alarm Source,Calibration Changed,Logging Started,Alarm Delay Counter (ms),Alarm Reset Counter (ms),Alarm Delay Limit (ms),Alarm Reset Limit (s)")
-            ElapsedTime = 0
+                SW.WriteLine("Time (s),Pressure (inHg/PSIg),Lower Limit (Lambda),Lambda,Upper Limit (Lambda),Alarm Status,Alarm Source,Calibration Changed,Logging Started,Alarm Delay Counter (ms),Alarm Reset Counter (ms),Alarm Delay Limit (ms),Alarm Reset Limit (s)")
+                ElapsedTime = 0
 
-            For Each DP In Me.m_DataPoints
-                ' Pressure is written in raw units, rounded to a whole number. The limits and
-                ' lambda stay in lambda, not AFR.
-                SW.WriteLine(ElapsedTime.ToString("F3") & "," & CInt(DP.Pressure_PSIg_InHg).ToString & "," & DP.LowerLimit.ToString & "," & DP.Lambda.ToString & "," & DP.UpperLimit.ToString & "," & DP.AlarmOnFlag.ToString & "," & CInt(DP.AlarmSource).ToString & "," & DP.CalibrationChanged.ToString & "," & DP.LoggingStarted.ToString & "," & DP.AlarmTimer.ToString & "," & DP.ResetTimer.ToString & "," & DP.AlarmDelayTime.ToString & "," & DP.AlarmResetTime.ToString)
-                ' Each row is placed 50 ms after the previous one, the same spacing used for the
-                ' marks in ToSTF.
-                ElapsedTime += 0.05
-            Next
+                For Each DP In Me.m_DataPoints
+                    ' Pressure is written in raw units, rounded to a whole number. The limits and
+                    ' lambda stay in lambda, not AFR.
+                    SW.WriteLine(ElapsedTime.ToString("F3") & "," & CInt(DP.Pressure_PSIg_InHg).ToString & "," & DP.LowerLimit.ToString & "," & DP.Lambda.ToString & "," & DP.UpperLimit.ToString & "," & DP.AlarmOnFlag.ToString & "," & CInt(DP.AlarmSource).ToString & "," & DP.CalibrationChanged.ToString & "," & DP.LoggingStarted.ToString & "," & DP.AlarmTimer.ToString & "," & DP.ResetTimer.ToString & "," & DP.AlarmDelayTime.ToString & "," & DP.AlarmResetTime.ToString)
+                    ' Each row is placed 50 ms after the previous one, the same spacing used for the
+                    ' marks in ToSTF.
+                    ElapsedTime += 0.05
+                Next
 
-            SW.Close()
+            End Using
             ToCSV = True
         Catch ex As Exception
             ToCSV = False

@@ -114,8 +114,8 @@ Public Class SDRxMessages
             '========================================================================
             If PacketNumber = TotalPackets Then
                 ' For example, a 150-byte buffer takes three packets of 61, 61 and 28 bytes, with
-                ' the last one copied to index 122.
-                BytesThisPacket = DestinationBuffer.Length Mod 61
+                ' the last one copied to index 122; a 122-byte buffer's last packet is a full 61.
+                BytesThisPacket = (DestinationBuffer.Length - 1) Mod 61 + 1
             Else
                 ' Matches HID_NUM_DATA_BYTES: a 64-byte packet less its 3 header bytes.
                 BytesThisPacket = 61 ' Default value for BytesThisPacket

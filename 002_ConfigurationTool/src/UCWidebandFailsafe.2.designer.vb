@@ -448,7 +448,7 @@ Partial Class UCWidebandFailsafe
         '
         Me.radioFlashType.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.radioFlashType.AutoSizeInLayoutControl = True
-        Me.radioFlashType.EditValue = "Backlighting"
+        Me.radioFlashType.EditValue = "Nothing"
         Me.radioFlashType.Location = New System.Drawing.Point(12, 19)
         Me.radioFlashType.Name = "radioFlashType"
         Me.radioFlashType.Properties.Appearance.BackColor = System.Drawing.Color.Transparent

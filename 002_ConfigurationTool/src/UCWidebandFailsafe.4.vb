@@ -28,7 +28,7 @@ Partial Public Class UCWidebandFailsafe
         '------------------------------------
         'Given no space to the right of the plot
         '------------------------------------
-        TChart1.Height = TChart1.Parent.Height - grpConfig.Height - grpRPM.Height - m_TYPICALMAXDISPLAYEDPRESSURE_PSI
+        TChart1.Height = TChart1.Parent.Height - grpConfig.Height - grpRPM.Height - 30
         TChart1.Width = TChart1.Parent.Width - TableLayoutPanel1.Width - 5
 
         '------------------------------------

@@ -73,11 +73,11 @@ Partial Public Class UCWidebandFailsafe
         PiComputeLimitSlopes()
     End Sub
 
-    Private Sub nudGuardTime_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub nudGuardTime_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles nudGuardTime.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub nudGuardTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub nudGuardTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudGuardTime.ValueChanged
         ' This function is used to hide the caret after the mouse is used in the numeric up/down
         HideCaret(nudGuardTime.Controls(1).Handle.ToInt32)
     End Sub
@@ -86,11 +86,11 @@ Partial Public Class UCWidebandFailsafe
     ''' Every typed character is swallowed, so the value changes only through the spin buttons or
     ''' arrow keys.
     ''' </summary>
-    Private Sub nudAlarmResetTime_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles nudGuardTime.KeyPress
+    Private Sub nudAlarmResetTime_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles nudAlarmResetTime.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub nudAlarmResetTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudGuardTime.ValueChanged
+    Private Sub nudAlarmResetTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudAlarmResetTime.ValueChanged
         ' This function is used to hide the caret after the mouse is used in the numeric up/down
         HideCaret(nudAlarmResetTime.Controls(1).Handle.ToInt32)
     End Sub
@@ -445,7 +445,7 @@ Partial Public Class UCWidebandFailsafe
     ''' <summary>
     ''' Tab swaps between the two lines. From no selection it picks the upper line, focuses the
     ''' chart and starts at point 0. Arrow keys move or step the selected point. These keys all
-    ''' return True, so they never move focus.
+    ''' return True, so they never move focus; any other key gets the usual dialog key handling.
     ''' </summary>
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         Select Case keyData
@@ -518,7 +518,7 @@ Partial Public Class UCWidebandFailsafe
                 Return True
         End Select
 
-        Return MyBase.IsInputKey(keyData)
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
     ''' <summary>

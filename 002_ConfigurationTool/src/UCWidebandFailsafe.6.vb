@@ -715,15 +715,15 @@ Partial Public Class UCWidebandFailsafe
                     ' Example: pre red 10 to 10 against green 10 to 10 moves green to 11 to 11.
                     rangePostInstLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Maximum + 1, rangePreRedLEDTrackbar.Value.Maximum + 1)
                 Else
-                    ' The neighbour keeps its maximum. Example: pre red 10 to 10 against green 8
-                    ' to 15 gives green 11 to 15.
-                    rangePostInstLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Maximum + 1, rangePostInstLEDTrackbar.Value.Maximum)
+                    ' The neighbour keeps its maximum unless pre red reaches it. Example: pre red
+                    ' 10 to 10 against green 8 to 15 gives green 11 to 15, against 8 to 9 gives 11 to 11.
+                    rangePostInstLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Maximum + 1, Math.Max(rangePreRedLEDTrackbar.Value.Maximum + 1, rangePostInstLEDTrackbar.Value.Maximum))
                 End If
 
             Else
                 ' Trims pre red to end one below the neighbour. Example: pre red 5 to 9 against
                 ' green 8 to 15 becomes 5 to 7.
-                rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Minimum, rangePostInstLEDTrackbar.Value.Minimum - 1)
+                rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(Math.Min(rangePreRedLEDTrackbar.Value.Minimum, rangePostInstLEDTrackbar.Value.Minimum - 1), rangePostInstLEDTrackbar.Value.Minimum - 1)
             End If
 
         End If

@@ -132,7 +132,7 @@ Partial Public Class UCWidebandFailsafe
                     If preRedTarget.Value.Maximum = preRedTarget.Value.Minimum Then
                         preRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum - 1, setValue.Value.Maximum - 1)
                     Else
-                        preRedTarget.EditValue = New TrackBarRange(preRedTarget.Value.Minimum, setValue.Value.Minimum - 1)
+                        preRedTarget.EditValue = New TrackBarRange(Math.Min(preRedTarget.Value.Minimum, setValue.Value.Minimum - 1), setValue.Value.Minimum - 1)
                     End If
                 Else
                     If setValue.Value.Maximum = setValue.Value.Minimum Then
@@ -144,7 +144,7 @@ Partial Public Class UCWidebandFailsafe
             Else
                 ' A wider pre-orange range always gives way by raising its own Minimum. With
                 ' pre-red at 3–8 and pre-orange at 6–12, pre-orange becomes 9–12.
-                setValue.EditValue = New TrackBarRange(preRedTarget.Value.Maximum + 1, setValue.Value.Maximum)
+                setValue.EditValue = New TrackBarRange(preRedTarget.Value.Maximum + 1, Math.Max(preRedTarget.Value.Maximum + 1, setValue.Value.Maximum))
             End If
         End If
 
@@ -164,12 +164,12 @@ Partial Public Class UCWidebandFailsafe
                     If grnTarget.Value.Maximum = grnTarget.Value.Minimum Then
                         grnTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, setValue.Value.Maximum + 1)
                     Else
-                        grnTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, grnTarget.Value.Maximum)
+                        grnTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, Math.Max(setValue.Value.Maximum + 1, grnTarget.Value.Maximum))
                     End If
                 End If
             Else
                 ' With green at 10–15, a pre-orange range of 7–12 is cut to 7–9.
-                setValue.EditValue = New TrackBarRange(setValue.Value.Minimum, grnTarget.Value.Minimum - 1)
+                setValue.EditValue = New TrackBarRange(Math.Min(setValue.Value.Minimum, grnTarget.Value.Minimum - 1), grnTarget.Value.Minimum - 1)
             End If
         End If
 
@@ -292,10 +292,10 @@ Partial Public Class UCWidebandFailsafe
                 If preOrgTarget.Value.Maximum = preOrgTarget.Value.Minimum Then
                     preOrgTarget.EditValue = New TrackBarRange(setValue.Value.Maximum - 1, setValue.Value.Maximum - 1)
                 Else
-                    preOrgTarget.EditValue = New TrackBarRange(preOrgTarget.Value.Minimum, setValue.Value.Minimum - 1)
+                    preOrgTarget.EditValue = New TrackBarRange(Math.Min(preOrgTarget.Value.Minimum, setValue.Value.Minimum - 1), setValue.Value.Minimum - 1)
                 End If
             Else
-                setValue.EditValue = New TrackBarRange(preOrgTarget.Value.Maximum + 1, setValue.Value.Maximum)
+                setValue.EditValue = New TrackBarRange(preOrgTarget.Value.Maximum + 1, Math.Max(preOrgTarget.Value.Maximum + 1, setValue.Value.Maximum))
             End If
         End If
 
@@ -306,10 +306,10 @@ Partial Public Class UCWidebandFailsafe
                 If preRedTarget.Value.Maximum = preRedTarget.Value.Minimum Then
                     preRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, setValue.Value.Maximum + 1)
                 Else
-                    preRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, preRedTarget.Value.Maximum)
+                    preRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, Math.Max(setValue.Value.Maximum + 1, preRedTarget.Value.Maximum))
                 End If
             Else
-                setValue.EditValue = New TrackBarRange(setValue.Value.Minimum, preRedTarget.Value.Minimum - 1)
+                setValue.EditValue = New TrackBarRange(Math.Min(setValue.Value.Minimum, preRedTarget.Value.Minimum - 1), preRedTarget.Value.Minimum - 1)
             End If
         End If
 
@@ -379,7 +379,7 @@ Partial Public Class UCWidebandFailsafe
                     If grnTarget.Value.Maximum = grnTarget.Value.Minimum Then
                         grnTarget.EditValue = New TrackBarRange(setValue.Value.Maximum - 1, setValue.Value.Maximum - 1)
                     Else
-                        grnTarget.EditValue = New TrackBarRange(grnTarget.Value.Minimum, setValue.Value.Minimum - 1)
+                        grnTarget.EditValue = New TrackBarRange(Math.Min(grnTarget.Value.Minimum, setValue.Value.Minimum - 1), setValue.Value.Minimum - 1)
                     End If
                 Else
                     If setValue.Value.Maximum = setValue.Value.Minimum Then
@@ -389,7 +389,7 @@ Partial Public Class UCWidebandFailsafe
                     End If
                 End If
             Else
-                setValue.EditValue = New TrackBarRange(grnTarget.Value.Maximum + 1, setValue.Value.Maximum)
+                setValue.EditValue = New TrackBarRange(grnTarget.Value.Maximum + 1, Math.Max(grnTarget.Value.Maximum + 1, setValue.Value.Maximum))
             End If
         End If
 
@@ -409,11 +409,11 @@ Partial Public Class UCWidebandFailsafe
                     If posRedTarget.Value.Maximum = posRedTarget.Value.Minimum Then
                         posRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, setValue.Value.Maximum + 1)
                     Else
-                        posRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, posRedTarget.Value.Maximum)
+                        posRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, Math.Max(setValue.Value.Maximum + 1, posRedTarget.Value.Maximum))
                     End If
                 End If
             Else
-                setValue.EditValue = New TrackBarRange(setValue.Value.Minimum, posRedTarget.Value.Minimum - 1)
+                setValue.EditValue = New TrackBarRange(Math.Min(setValue.Value.Minimum, posRedTarget.Value.Minimum - 1), posRedTarget.Value.Minimum - 1)
 
             End If
         End If

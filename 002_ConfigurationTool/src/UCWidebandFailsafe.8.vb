@@ -199,7 +199,7 @@ Partial Public Class UCWidebandFailsafe
                     If AdjacentTrackBar.Value.Maximum = AdjacentTrackBar.Value.Minimum Then
                         AdjacentTrackBar.EditValue = New TrackBarRange(SelectedTrackBar.Value.Maximum - 1, SelectedTrackBar.Value.Maximum - 1)
                     Else
-                        AdjacentTrackBar.EditValue = New TrackBarRange(AdjacentTrackBar.Value.Minimum, SelectedTrackBar.Value.Minimum - 1)
+                        AdjacentTrackBar.EditValue = New TrackBarRange(Math.Min(AdjacentTrackBar.Value.Minimum, SelectedTrackBar.Value.Minimum - 1), SelectedTrackBar.Value.Minimum - 1)
                     End If
 
                 Else
@@ -214,8 +214,9 @@ Partial Public Class UCWidebandFailsafe
                 End If
             Else
                 ' A red span keeps its maximum, and its minimum is raised to one past the
-                ' neighbour. For example, red 12..25 with neighbour maximum 15 becomes 16..25.
-                SelectedTrackBar.EditValue = New TrackBarRange(AdjacentTrackBar.Value.Maximum + 1, SelectedTrackBar.Value.Maximum)
+                ' neighbour. For example, red 12..25 with neighbour maximum 15 becomes 16..25, and
+                ' red 12..14 within it becomes 16..16.
+                SelectedTrackBar.EditValue = New TrackBarRange(AdjacentTrackBar.Value.Maximum + 1, Math.Max(AdjacentTrackBar.Value.Maximum + 1, SelectedTrackBar.Value.Maximum))
             End If
 
         End If
@@ -299,10 +300,10 @@ Partial Public Class UCWidebandFailsafe
         End If
 
         'draw percentage text on progress bar
-        Using g As Graphics = Target.CreateGraphics
+        Using g As Graphics = Target.CreateGraphics, TextBrush As New SolidBrush(TextColor)
             ' Left puts the text 5 px from the left edge, and Centered centres it
             ' horizontally. Vertical centring applies in both cases.
-            g.DrawString(Text, TextFont, New SolidBrush(TextColor), New PointF(CSng(IIf(Location = ProgressBarTextLocation.Left, 5, (Target.Width / 2) - (g.MeasureString(Text, TextFont).Width / 2))), CSng((Target.Height / 2) - (g.MeasureString(Text, TextFont).Height / 2))))
+            g.DrawString(Text, TextFont, TextBrush, New PointF(CSng(IIf(Location = ProgressBarTextLocation.Left, 5, (Target.Width / 2) - (g.MeasureString(Text, TextFont).Width / 2))), CSng((Target.Height / 2) - (g.MeasureString(Text, TextFont).Height / 2))))
         End Using
 
     End Sub

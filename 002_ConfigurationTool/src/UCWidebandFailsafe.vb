@@ -87,7 +87,7 @@ Partial Public Class UCWidebandFailsafe
     ''' The maximum and minimum are Double while the typical value is Single, so comparing them
     ''' against Single readings widens the readings to Double.
     ''' </summary>
-    Private Const m_MAXDISPLAYEDLAMBDA As Double = 1.2925
+    Private Const m_MAXDISPLAYEDLAMBDA As Double = 1.2585
     Private Const m_MINDISPLAYEDLAMBDA As Double = 0.544217
 
     ''' <summary>

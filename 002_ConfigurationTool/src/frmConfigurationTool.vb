@@ -108,8 +108,8 @@ Public Class frmConfigurationTool
 
 #Region " Tools menu handlers "
     ''' <summary>
-    ''' This item, Options and Update Firmware are enabled only while the device is connected, as
-    ''' set in PiHandleDeviceConnect.
+    ''' This item, Options and Update Firmware are enabled only while the device is connected and
+    ''' has a faceplate, as set in PiHandleDeviceConnect.
     ''' </summary>
     Private Sub ResetAllToFactoryDefaultsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetAllToFactoryDefaultsToolStripMenuItem.Click
         CType(m_UCActiveDevice, IUCDevice).ResetToFactory()
@@ -187,7 +187,7 @@ Public Class frmConfigurationTool
 
         ' Each 50 ms pass reconnects any device in DeviceList that has dropped, until CancelAsync
         ' is called.
-        Do While Not CBool(m_CommsBackgroundWorker.CancellationPending)
+        Do While Not CBool(CType(sender, BackgroundWorker).CancellationPending)
 
             'Connect devices in DevicesList
             For Each dev As IDevice In m_CommsManager.DeviceList
@@ -209,7 +209,7 @@ Public Class frmConfigurationTool
         Loop
 
         'Shut down this worker if requested
-        If m_CommsBackgroundWorker.CancellationPending Then
+        If CType(sender, BackgroundWorker).CancellationPending Then
             ' Marks the worker's result as cancelled, since the loop only exits on a cancellation
             ' request.
             e.Cancel = True
@@ -239,9 +239,9 @@ Public Class frmConfigurationTool
         If My.Resources.go IsNot Nothing Then
             tslblConnectionStatus.Image = My.Resources.go
         End If
-        OptionsToolStripMenuItem.Enabled = True
-        UpdateFirmwareToolStripMenuItem.Enabled = True
-        ResetAllToFactoryDefaultsToolStripMenuItem.Enabled = True
+        OptionsToolStripMenuItem.Enabled = m_UCActiveDevice IsNot Nothing
+        UpdateFirmwareToolStripMenuItem.Enabled = m_UCActiveDevice IsNot Nothing
+        ResetAllToFactoryDefaultsToolStripMenuItem.Enabled = m_UCActiveDevice IsNot Nothing
         tslblCurrentDevice.Text = m_CommsManager.ActiveDevice.Name & " - Firmware : " & m_CommsManager.ActiveDevice.Version
         tsProgress.Style = ProgressBarStyle.Marquee
     End Sub
@@ -277,7 +277,7 @@ Public Class frmConfigurationTool
         m_CommsManager.ActiveDevice.Disconnect()
 
         'Shut down the UserControl faceplates (m_UCActiveDevice)
-        m_UCActiveDevice.Dispose()
+        If m_UCActiveDevice IsNot Nothing Then m_UCActiveDevice.Dispose()
         m_UCActiveDevice = Nothing
 
         ' Close the main form

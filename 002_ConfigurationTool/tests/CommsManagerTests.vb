@@ -19,6 +19,11 @@ Public Class CommsManagerTests
         Next
         Assert.False(comms.QueueTxMessage(CType(101, SDTxMessages.eTxMessageID)))
         Assert.Equal(100, comms.WriteTxFIFO())
+
+        ' Without the dialog the first device in the list is the active one.
+        Dim direct As New CCommsManager(False)
+        Assert.True(direct.QueueTxMessage(SDTxMessages.eTxMessageID.AlarmTestRequest))
+        Assert.Equal(1, direct.WriteTxFIFO())
     End Sub
 
 End Class

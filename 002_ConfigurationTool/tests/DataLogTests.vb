@@ -103,8 +103,24 @@ Public Class DataLogTests
 
         Assert.StartsWith("STF", text)
         Assert.Contains("LoggingPaused" & vbTab & "200", text)
-        Assert.Contains("Name" & vbTab & "Manifold Pressure" & vbLf & "Rate" & vbTab & "200" & vbLf & "Units" & vbTab & "pressure:psi" & vbLf & "Minimum" & vbTab & "-5" & vbLf & "Maximum" & vbTab & "8" & vbLf & "Values" & vbTab & "-5" & vbTab & "8", text)
-        Assert.Contains("Name" & vbTab & "AFR" & vbLf & "Rate" & vbTab & "200" & vbLf & "Units" & vbTab & "afr:AFR Gasoline" & vbLf & "Minimum" & vbTab & "14.7", text)
+        Assert.Contains("Name" & vbTab & "Manifold Pressure" & vbLf & "Rate" & vbTab & "20" & vbLf & "Units" & vbTab & "pressure:psi" & vbLf & "Minimum" & vbTab & "-5" & vbLf & "Maximum" & vbTab & "8" & vbLf & "Values" & vbTab & "-5" & vbTab & "8", text)
+        Assert.Contains("Name" & vbTab & "AFR" & vbLf & "Rate" & vbTab & "20" & vbLf & "Units" & vbTab & "afr:AFR Gasoline" & vbLf & "Minimum" & vbTab & "14.7", text)
+    End Sub
+
+    <Fact>
+    Public Sub ImportsAHexFileAndClosesIt()
+        Dim path As String = IO.Path.GetTempFileName()
+        ' One record, then a partial one.
+        IO.File.WriteAllBytes(path, New Byte() {10, 0, 100, 0, 0, 0, 0, 0, 1})
+        Dim log As New CDataLog
+        Using answers As New DialogAnswerer(DialogResult.OK)
+            log.FromHEX(path, Calibration(0, 0))
+            Assert.Equal({"end of file"}, answers.Texts)
+        End Using
+        Assert.Equal(1, log.Count)
+        Using New IO.FileStream(path, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+        End Using
+        IO.File.Delete(path)
     End Sub
 
     ''' <summary>Compares the limits to four places.</summary>

@@ -6,8 +6,12 @@ Imports System.Reflection
 ''' </summary>
 Public Class JobTests
 
-    Private Shared Sub PressKey(ByVal faceplate As UCWidebandFailsafe, ByVal key As Keys)
-        GetType(UCWidebandFailsafe).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(faceplate, New Object() {key})
+    Private Shared Function PressKey(ByVal faceplate As UCWidebandFailsafe, ByVal key As Keys) As Boolean
+        Return CBool(GetType(UCWidebandFailsafe).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(faceplate, New Object() {key}))
+    End Function
+
+    Private Shared Sub ReleaseMouse(ByVal control As Control)
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
     End Sub
 
     ''' <summary>
@@ -105,6 +109,8 @@ Public Class JobTests
             PressKey(faceplate, Keys.Down)
             Assert.Equal(16.2, faceplate.TCUpperLimitLine.YValues(0), 4)
             Assert.Equal(11.3, faceplate.TCLowerLimitLine.YValues(0), 4)
+            ' Other keys get the usual handling: Shift+Tab moves the focus.
+            Assert.True(PressKey(faceplate, Keys.Shift Or Keys.Tab))
             WaitFor(Function() device.Saw("DeviceConfigurationData: stored firmware 2.2, guard 500 ms, reset 5 s, LS invert 0, pulses 2, pressure mode 0, AFR mode 0, limits at 0 11.30 to 16.20"), "the moved points")
             ' The first segment's upper line runs from 16.2 at -8 to the device's 15.75 at -4.
             Dim config As CWidebandFailsafe.sDeviceConfigurationData = Failsafe(main).DeviceConfigurationData
@@ -172,6 +178,17 @@ Public Class JobTests
             faceplate.radioFaceplateColor.EditValue = "WHITE"
             Assert.Equal("WHITE", Global.ConfigurationTool.My.MySettings.Default.FacePlateColor)
             faceplate.radioFaceplateColor.EditValue = "BLACK"
+
+            ' A red zone within orange's moves just past it; a red point on orange's start pushes
+            ' orange below it.
+            faceplate.rangePostOrgLED.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(19, 23)
+            faceplate.rangePostRedLED.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(20, 22)
+            ReleaseMouse(faceplate.rangePostRedLED)
+            Assert.Equal(New DevExpress.XtraEditors.Repository.TrackBarRange(24, 24), faceplate.rangePostRedLED.EditValue)
+            faceplate.rangePostOrgLED.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(22, 23)
+            faceplate.rangePostRedLED.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(22, 22)
+            ReleaseMouse(faceplate.rangePostRedLED)
+            Assert.Equal(New DevExpress.XtraEditors.Repository.TrackBarRange(21, 21), faceplate.rangePostOrgLED.EditValue)
         End Sub)
     End Sub
 

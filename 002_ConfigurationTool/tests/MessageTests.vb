@@ -52,6 +52,17 @@ Public Class MessageTests
     End Sub
 
     <Fact>
+    Public Sub AMessageOfWholePacketsKeepsItsLastPacket()
+        Dim received As New List(Of Object)
+        Dim rx As SDRxMessages = Receiver(received)
+        ReDim rx.m_PeriodicDataBuffer(61 - 1)
+        Dim packet As Byte() = New Byte() {&H81, 1, 1}.Concat(New Byte(60) {}).ToArray()
+        BitConverter.GetBytes(14.7F).CopyTo(packet, 3 + 8)
+        Assert.True(rx.ProcessRxData(packet))
+        Assert.Equal(14.7F, CType(received.Single(), CWidebandFailsafe.sPeriodicData).AFR)
+    End Sub
+
+    <Fact>
     Public Sub PacketsThatDoNotFitTheMessageAreRejected()
         Dim received As New List(Of Object)
         Dim rx As SDRxMessages = Receiver(received)

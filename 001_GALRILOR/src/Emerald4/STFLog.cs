@@ -8,7 +8,7 @@ namespace GALRILOR.Emerald4
 {
 	public enum STFLoggingRates
 	{
-		Hz200 = 200
+		Hz20 = 20
 	}
 
 	public enum STFMinMaxMode
