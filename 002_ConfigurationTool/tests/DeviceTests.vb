@@ -52,7 +52,10 @@ Public Class DeviceTests
                                                                SyncLock states : states.Add(failsafe.IsConnected) : End SyncLock
                                                            End Sub
         device.Dispose()
-        WaitFor(Function() failsafe.IsConnected = False, "the disconnection")
+        ' The flag falls just before the event is raised, so the wait is for the event.
+        WaitFor(Function()
+                    SyncLock states : Return states.Count > 0 : End SyncLock
+                End Function, "the disconnection")
         SyncLock states
             Assert.Equal(New Boolean() {False}, states.ToArray())
         End SyncLock

@@ -47,6 +47,7 @@ Public Class JobTests
                 Assert.Equal("Connected", main.tslblConnectionStatus.Text)
                 Assert.True(main.UpdateFirmwareToolStripMenuItem.Enabled AndAlso main.ResetAllToFactoryDefaultsToolStripMenuItem.Enabled)
                 WaitFor(Function() faceplate.cmdDownloadLog.Enabled AndAlso faceplate.cmdTestAlarm.Enabled, "the device's buttons")
+                WaitFor(Function() faceplate.lblSystemStatus.Text = "System Ready", "the device's status")
             End Using
 
             WaitFor(Function() main.tslblConnectionStatus.Text = "Disconnected", "the device to go")
