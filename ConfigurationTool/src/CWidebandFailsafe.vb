@@ -254,8 +254,8 @@ Public Class CWidebandFailsafe
         ' Worked example: the 433-byte device configuration gives 433 \ 61 = 7 with remainder 6,
         ' so 8 packets. The last one carries 6 payload bytes and the rest stay zero. An empty
         ' array yields zero packets, so nothing is written.
-        Dim PacketsNeeded As Integer = RawDataBytes.Length \ 61
-        Dim Remainder As Integer = RawDataBytes.Length Mod 61
+        Dim PacketsNeeded As Integer = RawDataBytes.Length \ CHIDDevice.HID_NUM_DATA_BYTES
+        Dim Remainder As Integer = RawDataBytes.Length Mod CHIDDevice.HID_NUM_DATA_BYTES
 
         If (Remainder > 0) Then
             NumberOfPackets = (PacketsNeeded + 1)
@@ -265,19 +265,19 @@ Public Class CWidebandFailsafe
 
         Dim Packets(NumberOfPackets - 1)() As Byte
         For i As Integer = 0 To (NumberOfPackets - 1)
-            ReDim Packets(i)(64 - 1)
+            ReDim Packets(i)(CHIDDevice.HID_TOTAL_BYTES - 1)
         Next
 
         For i As Integer = 0 To Packets.GetUpperBound(0)
             ' The packet number and count go through CByte, so more than 255 packets (over 15555
             ' bytes) throws OverflowException. Write catches it, so nothing is sent.
-            Packets(i)(0) = CByte(MessageID)
-            Packets(i)(1) = CByte(i + 1)
-            Packets(i)(2) = CByte(NumberOfPackets)
+            Packets(i)(CHIDDevice.HID_IDX_MESSAGEID) = CByte(MessageID)
+            Packets(i)(CHIDDevice.HID_IDX_PACKETNUMBER) = CByte(i + 1)
+            Packets(i)(CHIDDevice.HID_IDX_PACKETCOUNT) = CByte(NumberOfPackets)
 
             ' Payload fills indexes 3..63 in order, so the receiver must rebuild the message by
             ' packet number.
-            For k As Integer = 3 To 63
+            For k As Integer = CHIDDevice.HID_IDX_DATASTART To CHIDDevice.HID_TOTAL_BYTES - 1
                 If (ByteCount <= RawDataBytes.GetUpperBound(0)) Then
                     Packets(i)(k) = RawDataBytes(ByteCount)
                     ByteCount += 1

@@ -107,7 +107,7 @@ Public Class SDRxMessages
             ' If we had multiple packets then store this message longer than 61 byte
             ' message
             '========================================================================
-            MessageStartIndex = 61 * (PacketNumber - 1)
+            MessageStartIndex = CHIDDevice.HID_NUM_DATA_BYTES * (PacketNumber - 1)
 
             '========================================================================
             ' If this is the last packet then the size will be different
@@ -115,10 +115,10 @@ Public Class SDRxMessages
             If PacketNumber = TotalPackets Then
                 ' For example, a 150-byte buffer takes three packets of 61, 61 and 28 bytes, with
                 ' the last one copied to index 122; a 122-byte buffer's last packet is a full 61.
-                BytesThisPacket = (DestinationBuffer.Length - 1) Mod 61 + 1
+                BytesThisPacket = (DestinationBuffer.Length - 1) Mod CHIDDevice.HID_NUM_DATA_BYTES + 1
             Else
-                ' Matches HID_NUM_DATA_BYTES: a 64-byte packet less its 3 header bytes.
-                BytesThisPacket = 61 ' Default value for BytesThisPacket
+                ' A 64-byte packet less its 3 header bytes.
+                BytesThisPacket = CHIDDevice.HID_NUM_DATA_BYTES ' Default value for BytesThisPacket
             End If
 
             '================================================================

@@ -25,7 +25,7 @@ Partial Public Class UCWidebandFailsafe
         ' AlarmResetTime
         If chkDisableReset.Checked Then
             ' When reset is disabled, 99 is stored in place of the up/down value.
-            m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime = 99
+            m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime = CWidebandFailsafe.ALARMRESETDISABLEVALUE
         Else
             m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime = nudAlarmResetTime.Value
         End If
@@ -319,15 +319,15 @@ Partial Public Class UCWidebandFailsafe
                 Exit Sub
             End If
 
-            ' The 250 is compared with a difference in Y-axis values, not pixels.
-            If DiffLimLine2 < DiffLimLine1 And DiffLimLine2 < 250 Then
+            ' m_MAXCLICKDISTANCE is compared with a difference in Y-axis values, not pixels.
+            If DiffLimLine2 < DiffLimLine1 And DiffLimLine2 < m_MAXCLICKDISTANCE Then
                 m_eCurrentDragPointSeries = eCurrentDragPointSeries.Upper
                 m_DragPointXValue = TCDragPointUpper.Series.CalcXPos(fAFROffset2)
                 m_DragPointYValue = TCDragPointUpper.Series.CalcYPos(fAFROffset2)
                 m_PointIndex = fAFROffset2
 
                 Cursor = Cursors.SizeNS
-            ElseIf DiffLimLine2 >= DiffLimLine1 And DiffLimLine1 < 250 Then
+            ElseIf DiffLimLine2 >= DiffLimLine1 And DiffLimLine1 < m_MAXCLICKDISTANCE Then
                 m_eCurrentDragPointSeries = eCurrentDragPointSeries.Lower
                 m_DragPointXValue = TCDragPointLower.Series.CalcXPos(fAFROffset1)
                 m_DragPointYValue = TCDragPointLower.Series.CalcYPos(fAFROffset1)
@@ -538,15 +538,15 @@ Partial Public Class UCWidebandFailsafe
     End Sub
 
     ''' <summary>
-    ''' Stepping past the axis maximum raises the axis by the same step, capped at 18.5 AFR or
-    ''' m_MAXDISPLAYEDLAMBDA. Past the cap the key is ignored. For example, a point at 17.95 with
+    ''' Stepping past the axis maximum raises the axis by the same step, capped at
+    ''' m_MAXDISPLAYEDAFR or m_MAXDISPLAYEDLAMBDA. Past the cap the key is ignored. For example, a point at 17.95 with
     ''' the axis at 18.0 and a step of 0.1 moves the axis to 18.1 and the point to 18.05.
     ''' </summary>
     Private Sub PiIncrementUpperLine(ByVal index As Int32, ByVal increment As Single)
         Dim newvalue = TCUpperLimitLine.YValues(index)
         If newvalue + increment > TCUpperLimitLine.GetVertAxis.Maximum Then
             If m_AFRMode = eAFRMode.AFR Then
-                If TChart1.Axes.Left.Maximum + increment <= 18.5 Then
+                If TChart1.Axes.Left.Maximum + increment <= m_MAXDISPLAYEDAFR Then
                     TChart1.Axes.Left.Maximum = TChart1.Axes.Left.Maximum + increment
                     TCUpperLimitLine.YValues(index) += increment
                 Else

@@ -261,9 +261,9 @@ Partial Public Class UCWidebandFailsafe
 
         If m_AFRMode = eAFRMode.AFR Then
             ' The left maximum is set per mode while the current left minimum is kept.
-            TChart1.Axes.Left.Maximum = 18.5
+            TChart1.Axes.Left.Maximum = m_TYPICALMAXDISPLAYEDAFR
         ElseIf m_AFRMode = eAFRMode.Lambda Then
-            TChart1.Axes.Left.Maximum = 1.2585F
+            TChart1.Axes.Left.Maximum = m_TYPICALMAXDISPLAYEDLAMBDA
         End If
 
         With m_WidebandFailsafe
@@ -284,7 +284,7 @@ Partial Public Class UCWidebandFailsafe
     Private Sub PiConfigureToolTips()
 
         'Setup tool tip
-        ToolTip1.AutoPopDelay = m_MAXCHARTPOINTS
+        ToolTip1.AutoPopDelay = 5000
         ToolTip1.InitialDelay = 1000
         ToolTip1.ReshowDelay = 500
         ToolTip1.ShowAlways = True
@@ -311,7 +311,7 @@ Partial Public Class UCWidebandFailsafe
             Label11.Enabled = False
             ' When reset is disabled, 99 is stored in place of a reset time. Unchecking the box
             ' restores the spinner's value.
-            m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime = Convert.ToUInt16(99)
+            m_WidebandFailsafe.DeviceConfigurationData.AlarmResetTime = CWidebandFailsafe.ALARMRESETDISABLEVALUE
         Else
             nudAlarmResetTime.Enabled = True
             Label11.Enabled = True
@@ -337,10 +337,10 @@ Partial Public Class UCWidebandFailsafe
     End Sub
 
     Private Sub tmrSlowRefresh_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSlowRefresh.Tick
-        ' The percentage treats 15104 logged points as a full logger, e.g. 7552 points shows as
-        ' 50.0%.
-        prgLogger.Value = m_WidebandFailsafe.PeriodicData.PointsLogged / 15104 * 100
-        lblLogger.Text = (CDbl(m_WidebandFailsafe.PeriodicData.PointsLogged) / 15104 * 100).ToString("N1") + "%"
+        ' The percentage treats m_MAXPAGECOUNT (15104) logged points as a full logger, e.g. 7552
+        ' points shows as 50.0%.
+        prgLogger.Value = m_WidebandFailsafe.PeriodicData.PointsLogged / m_MAXPAGECOUNT * 100
+        lblLogger.Text = (CDbl(m_WidebandFailsafe.PeriodicData.PointsLogged) / m_MAXPAGECOUNT * 100).ToString("N1") + "%"
 
         ' Any status other than these three leaves the previous image and text in place.
         Select Case m_WidebandFailsafe.PeriodicData.SystemStatus

@@ -101,9 +101,9 @@ Partial Public Class UCWidebandFailsafe
             cbPostOrgLED.Checked = CBool(m_WidebandFailsafe.GaugeConfigurationData.postOrgEnable)
 
             ' i is 0 here, so this skips off LEDs before the first zone.
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(0) = 0) Then
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) <> 0) Then
                             Exit Do
                         End If
@@ -118,7 +118,7 @@ Partial Public Class UCWidebandFailsafe
             ' by scan order and the enable flags. The scan must visit zones in the order
             ' PiSetGaugeConfiguration writes them: pre red, pre orange, green, post orange, post
             ' red.
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (Not (m_WidebandFailsafe.GaugeConfigurationData.PreRedEnable = 0)) Then
                     ' Trackbar positions are one less than array indexes, which undoes the +1 on
                     ' write. End takes i - 1 on each matching LED, so red at indexes 4 to 8 gives
@@ -126,7 +126,7 @@ Partial Public Class UCWidebandFailsafe
                     ' cannot hold, so the Catch below ends the load.
                     PreRedLEDStartPoint = CType(i - 1, Byte) ' define start point
 
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 1)) Then
                             Exit Do '' break out of this loop if LED is NOT pre red
                         Else
@@ -141,9 +141,9 @@ Partial Public Class UCWidebandFailsafe
 
             ' Skips the off (0) gap between zones only when one is present. Adjacent zones need no
             ' gap.
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 0) Then
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 0)) Then
                             Exit Do
                         End If
@@ -153,11 +153,11 @@ Partial Public Class UCWidebandFailsafe
                 End If
             End If
 
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (Not (m_WidebandFailsafe.GaugeConfigurationData.PreOrgEnable = 0)) Then
                     PreOrgLEDStartPoint = CType(i - 1, Byte)
 
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 3)) Then
                             Exit Do
                         Else
@@ -169,9 +169,9 @@ Partial Public Class UCWidebandFailsafe
                 End If
             End If
 
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 0) Then
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 0)) Then
                             Exit Do
                         End If
@@ -182,10 +182,10 @@ Partial Public Class UCWidebandFailsafe
             End If
 
             ' Green has no enable flag. It is always decoded here and always written back.
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 GrnLEDStartPoint = CType(i - 1, Byte)
 
-                Do Until i > 25
+                Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                     If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 2)) Then
                         Exit Do
                     Else
@@ -196,9 +196,9 @@ Partial Public Class UCWidebandFailsafe
                 Loop
             End If
 
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 0) Then
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 0)) Then
                             Exit Do
                         End If
@@ -208,11 +208,11 @@ Partial Public Class UCWidebandFailsafe
                 End If
             End If
 
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (Not (m_WidebandFailsafe.GaugeConfigurationData.postOrgEnable = 0)) Then
                     PostOrgLEDStartPoint = CType(i - 1, Byte)
 
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 3)) Then
                             Exit Do
                         Else
@@ -224,9 +224,9 @@ Partial Public Class UCWidebandFailsafe
                 End If
             End If
 
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(0) = 0) Then
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 0)) Then
                             Exit Do
                         End If
@@ -236,11 +236,11 @@ Partial Public Class UCWidebandFailsafe
                 End If
             End If
 
-            If i < 26 Then
+            If i < CWidebandFailsafe.NUMBEROFLEDS Then
                 If (Not (m_WidebandFailsafe.GaugeConfigurationData.PostRedEnable = 0)) Then
                     PostRedLEDStartPoint = CType(i - 1, Byte)
 
-                    Do Until i > 25
+                    Do Until i > CWidebandFailsafe.NUMBEROFLEDS - 1
                         If (Not (m_WidebandFailsafe.GaugeConfigurationData.BarGraphLED(i) = 1)) Then
                             Exit Do
                         Else
@@ -392,7 +392,7 @@ Partial Public Class UCWidebandFailsafe
 
                 ' Every LED is cleared first, so LEDs outside all zones end up off and a zone
                 ' shrunk since the last write leaves no stale colour.
-                For i = 0 To 25
+                For i = 0 To CWidebandFailsafe.NUMBEROFLEDS - 1
                     .GaugeConfigurationData.BarGraphLED(i) = 0
                 Next
 

@@ -323,8 +323,8 @@ Partial Public Class UCWidebandFailsafe
         ' SelectedIndex is compared with ePressureMode values, so the combo items must follow the
         ' enum order. Each range spans ten gridlines, e.g. -8..32 step 4 or -0.6..2.4 step 0.3.
         If cboPressScale.SelectedIndex = ePressureMode.inHgPSIg Then
-            TChart1.Axes.Bottom.Maximum = 32
-            TChart1.Axes.Bottom.Minimum = -8
+            TChart1.Axes.Bottom.Maximum = m_MAXDISPLAYEDPRESSURE_PSI
+            TChart1.Axes.Bottom.Minimum = m_MINDISPLAYEDPRESSURE_PSI
             TChart1.Axes.Bottom.Increment = 4
             TChart1.Axes.Bottom.Title.Caption = "Pressure (InHg + PSIg)"
             Label12.Text = "Alarm Press (InHg + PSIg):"
@@ -335,8 +335,8 @@ Partial Public Class UCWidebandFailsafe
 
         ElseIf cboPressScale.SelectedIndex = ePressureMode.Bar Then
 
-            TChart1.Axes.Bottom.Maximum = 2.4F
-            TChart1.Axes.Bottom.Minimum = -0.6F
+            TChart1.Axes.Bottom.Maximum = m_MAXDISPLAYEDPRESSURE_BAR
+            TChart1.Axes.Bottom.Minimum = m_MINDISPLAYEDPRESSURE_BAR
             TChart1.Axes.Bottom.Increment = 0.3F
             TChart1.Axes.Bottom.Title.Caption = "Pressure (Bar)"
             Label12.Text = "Alarm Press (Bar):"
@@ -345,8 +345,8 @@ Partial Public Class UCWidebandFailsafe
 
         ElseIf cboPressScale.SelectedIndex = ePressureMode.VACinHg Then
 
-            TChart1.Axes.Bottom.Maximum = 0
-            TChart1.Axes.Bottom.Minimum = -30
+            TChart1.Axes.Bottom.Maximum = m_MAXDISPLAYEDPRESSURE_VACInHg
+            TChart1.Axes.Bottom.Minimum = m_MINDISPLAYEDPRESSURE_VACInHg
             TChart1.Axes.Bottom.Increment = 3
             TChart1.Axes.Bottom.Title.Caption = "Pressure (Vacuum in InHg)"
             Label12.Text = "Alarm Press (VAC in InHg):"
@@ -355,8 +355,8 @@ Partial Public Class UCWidebandFailsafe
 
         ElseIf cboPressScale.SelectedIndex = ePressureMode.VACbar Then
 
-            TChart1.Axes.Bottom.Maximum = 0
-            TChart1.Axes.Bottom.Minimum = -1
+            TChart1.Axes.Bottom.Maximum = m_MAXDISPLAYEDPRESSURE_VACBar
+            TChart1.Axes.Bottom.Minimum = m_MINDISPLAYEDPRESSURE_VACBar
             TChart1.Axes.Bottom.Increment = 0.1
             TChart1.Axes.Bottom.Title.Caption = "Pressure (Vacuum in Bar)"
             Label12.Text = "Alarm Press (VAC in Bar):"
@@ -381,8 +381,8 @@ Partial Public Class UCWidebandFailsafe
         If cboAFRScale.SelectedIndex = eAFRMode.AFR Then
             TChart1.Axes.Left.Title.Caption = "Air to Fuel Ratio"
             TChart1.Axes.Left.Increment = 1
-            TChart1.Axes.Left.Maximum = 18.5
-            TChart1.Axes.Left.Minimum = 8
+            TChart1.Axes.Left.Maximum = m_TYPICALMAXDISPLAYEDAFR
+            TChart1.Axes.Left.Minimum = m_MINDISPLAYEDAFR
 
             TCAFRPoints.Title = "AFR vs Pressure"
             Label13.Text = "Alarm AFR:"
@@ -394,9 +394,9 @@ Partial Public Class UCWidebandFailsafe
         ElseIf cboAFRScale.SelectedIndex = eAFRMode.Lambda Then
             TChart1.Axes.Left.Title.Caption = "Lambda"
             ' 0.06802721088435375 equals 1/14.7, so one lambda gridline matches one AFR unit on
-            ' the AFR axis, and 1.2585F is 18.5/14.7, the AFR maximum in lambda.
+            ' the AFR axis, and the maximum is 18.5/14.7, the AFR maximum in lambda.
             TChart1.Axes.Left.Increment = 0.06802721088435375
-            TChart1.Axes.Left.Maximum = 1.2585F
+            TChart1.Axes.Left.Maximum = m_TYPICALMAXDISPLAYEDLAMBDA
             TChart1.Axes.Left.Minimum = m_MINDISPLAYEDLAMBDA
 
             TCAFRPoints.Title = "Lambda vs Pressure"
