@@ -9,17 +9,14 @@ namespace GALRILOR.Common
 	{
 		public DeviceNotConnectedException(string message, Exception innerException) : base(message, innerException)
 		{
-			return;
 		}
 
 		public DeviceNotConnectedException(string message) : base(message)
 		{
-			return;
 		}
 
 		public DeviceNotConnectedException()
 		{
-			return;
 		}
 	}
 }

@@ -26,7 +26,6 @@ namespace GALRILOR.USB
 		public ConnectionChangedEventArgs(bool isConnected)
 		{
 			_isConnected = isConnected;
-			return;
 		}
 	}
 
@@ -168,13 +167,13 @@ namespace GALRILOR.USB
 			MethodInvoker detectedOnUSB;
 			// Compares the cached connection state with a fresh Find, since WM_DEVICECHANGE fires
 			// for any device, not only this vendor and product id.
-			bool flag = _pHIDDevice->IsConnected != 0;
-			bool flag2 = HIDOperation.Find(_vid, _pid);
+			bool wasConnected = _pHIDDevice->IsConnected != 0;
+			bool isPresent = HIDOperation.Find(_vid, _pid);
 			if (isArrival)
 			{
 				// An arrival only reports detection; connecting is left to the DetectedOnUSB
 				// handler calling Connect.
-				if (!flag && flag2)
+				if (!wasConnected && isPresent)
 				{
 					Debug.WriteLine("My device has been attached.");
 					detectedOnUSB = this.DetectedOnUSB;
@@ -187,7 +186,7 @@ namespace GALRILOR.USB
 			}
 			// Removal of some other device leaves this one findable, so disconnect only when ours
 			// is really gone.
-			if (flag && !flag2)
+			if (wasConnected && !isPresent)
 			{
 				Debug.WriteLine("My device has been removed.");
 				this.Disconnect();

@@ -25,17 +25,17 @@ namespace GALRILOR.USB
 		public unsafe HIDMonitor()
 		{
 			this._notifyHandle = null;
-			bool flag = false;
+			bool created = false;
 			try
 			{
 				// Forces handle creation now so Start can register for notifications; if creation
 				// throws, the control is disposed.
 				base.CreateControl();
-				flag = true;
+				created = true;
 			}
 			finally
 			{
-				if (!flag)
+				if (!created)
 				{
 					base.Dispose(true);
 				}
@@ -44,11 +44,9 @@ namespace GALRILOR.USB
 
 		public unsafe void Start()
 		{
-			void* voidptr;
-            voidptr = HIDOperation.RegisterUSBNotification((HWND__*) base.Handle.ToPointer());
-			this._notifyHandle = voidptr;
+			this._notifyHandle = HIDOperation.RegisterUSBNotification((HWND__*) base.Handle.ToPointer());
 			// A failed registration is only logged; no device events will arrive then.
-			if (voidptr == null)
+			if (this._notifyHandle == null)
 			{
 				Debug.WriteLine("Cannot register usb notification");
 			}
