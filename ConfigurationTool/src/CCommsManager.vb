@@ -72,14 +72,14 @@ Public Class CCommsManager
     '|    Process the TX message queue                                                                                                             |
     '+============================================================================================================================================+
     Public Function WriteTxFIFO() As Integer
-        Dim iIndex As Object = 0
+        Dim iIndex As Integer = 0
         While m_TxFIFO.Count > 0
             ' The whole queue is drained in the order requests were added.
             m_ActiveDevice.Write(CType(m_TxFIFO.Dequeue(), SDTxMessages.eTxMessageID))
             iIndex += 1
         End While
         ' Returns how many messages were written, 0 when the queue was empty.
-        Return CInt(iIndex)
+        Return iIndex
     End Function
     '+============================================================================================================================================+
     '|    Get list of all devices                                                                                                                  |

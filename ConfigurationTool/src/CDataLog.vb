@@ -305,10 +305,10 @@ Public Class CDataLog
             Dim UEGO_Heater_OverHeat_Error(MaxIndex) As Byte
             Dim UEGO_Heater_Timeout_Error(MaxIndex) As Byte
 
-            Dim StrAlarmCurrentFlag(MaxIndex) As Byte
-            Dim StrAlarmSource(MaxIndex) As Byte
-            Dim StrCalibrationChanged(MaxIndex) As Byte
-            Dim StrLoggingStarted(MaxIndex) As Byte
+            Dim AlarmStatus_Array(MaxIndex) As Byte
+            Dim AlarmSource_Array(MaxIndex) As Byte
+            Dim CalibrationChanged_Array(MaxIndex) As Byte
+            Dim LoggingStarted_Array(MaxIndex) As Byte
 
             Dim I As Integer
             Dim DP As m_DataPoint
@@ -336,14 +336,14 @@ Public Class CDataLog
                 AlarmThreshold_LowerLimit_Array(I) = DP.LowerLimit * 14.7
                 AlarmThreshold_UpperLimit_Array(I) = DP.UpperLimit * 14.7
                 If DP.AlarmSource <> eAlarmSource.NoSource Then
-                    StrAlarmCurrentFlag(I) = 1
+                    AlarmStatus_Array(I) = 1
                 Else
-                    StrAlarmCurrentFlag(I) = 0
+                    AlarmStatus_Array(I) = 0
                 End If
-                StrAlarmSource(I) = DP.AlarmSource
-                StrCalibrationChanged(I) = DP.CalibrationChanged
+                AlarmSource_Array(I) = DP.AlarmSource
+                CalibrationChanged_Array(I) = DP.CalibrationChanged
 
-                StrLoggingStarted(I) = DP.LoggingStarted
+                LoggingStarted_Array(I) = DP.LoggingStarted
                 If DP.LoggingStarted Then
                     ' A mark is placed at the sample index times 50 ms. It is added only when it
                     ' lies more than 50 ms after the previous flagged sample, so a run of
@@ -376,9 +376,9 @@ Public Class CDataLog
             STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Delay Limit", STFLoggingRates.Hz20, "time:ms", AlarmDelayTime_Array, STFMinMaxMode.AutoMinAutoMax, 0, 1000))
             STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Reset Counter", STFLoggingRates.Hz20, "time:ms", ResetTimer_Array, STFMinMaxMode.AutoMinAutoMax, 0, 10000)) ' 0 - 10,000
             STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Single)("Alarm Reset Limit", STFLoggingRates.Hz20, "time:ms", AlarmResetTime_Array, STFMinMaxMode.AutoMinAutoMax, 0, 10000)) ' 0 - 10,000
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Calibration Changed", STFLoggingRates.Hz20, String.Empty, StrCalibrationChanged, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Status", STFLoggingRates.Hz20, String.Empty, StrAlarmCurrentFlag, STFMinMaxMode.AutoMinAutoMax, 0, 5))
-            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Source", STFLoggingRates.Hz20, String.Empty, StrAlarmSource, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Calibration Changed", STFLoggingRates.Hz20, String.Empty, CalibrationChanged_Array, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Status", STFLoggingRates.Hz20, String.Empty, AlarmStatus_Array, STFMinMaxMode.AutoMinAutoMax, 0, 5))
+            STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("Alarm Source", STFLoggingRates.Hz20, String.Empty, AlarmSource_Array, STFMinMaxMode.AutoMinAutoMax, 0, 5))
             STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Ready", STFLoggingRates.Hz20, String.Empty, UEGO_Ready, STFMinMaxMode.AutoMinAutoMax, 0, 5))
             STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Low Voltage Error", STFLoggingRates.Hz20, String.Empty, UEGO_UnderVoltage_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))
             STF.Channels.Add(GALRILOR.Emerald4.STFChannel.Create(Of Byte)("UEGO Controller Error", STFLoggingRates.Hz20, String.Empty, UEGO_Controller_Error, STFMinMaxMode.AutoMinAutoMax, 0, 5))

@@ -8,10 +8,6 @@ Partial Public Class UCWidebandFailsafe
     Inherits System.Windows.Forms.UserControl
     Implements IUCDevice
 
-#Region " DragPoint Member Declarations "
-
-#End Region
-
     ''' <summary>
     ''' Copies the control values into the device configuration. It does nothing until a device
     ''' object is set. Each branch below writes only for the values it lists, so any other selection
@@ -108,7 +104,7 @@ Partial Public Class UCWidebandFailsafe
     End Sub
 
     ''' <summary>
-    ''' Adds one point taken from the log at index m_MAXCHARTPOINTS. Both bar modes plot
+    ''' Adds the newest m_MAXCHARTPOINTS points of the log. Both bar modes plot
     ''' Pressure_BAR, and both inHg modes plot Pressure_PSIgInHg.
     ''' </summary>
     Private Sub TCAddLoggedPoints(ByRef Data As CDataLog)
@@ -154,8 +150,7 @@ Partial Public Class UCWidebandFailsafe
                 Exit Sub
         End Select
         If m_PointIndex <> -1 Then
-            Dim index As Int32 = m_PointIndex
-            Dim CenterPoint As Point = New Point(renderSeries.CalcXPos(index), renderSeries.CalcYPos(index))
+            Dim CenterPoint As Point = New Point(renderSeries.CalcXPos(m_PointIndex), renderSeries.CalcYPos(m_PointIndex))
             Dim DragReticle As Rectangle = New Rectangle((CenterPoint.X - (renderSeries.Pointer.HorizSize)) - 8, _
                         (CenterPoint.Y - (renderSeries.Pointer.VertSize)) - 8, _
                         ((renderSeries.Pointer.HorizSize) + 8) * 2, _
@@ -245,34 +240,32 @@ Partial Public Class UCWidebandFailsafe
     ''' </summary>
     Private Function XValueToIndex(ByVal dXValue As Double, ByVal TCSeries As Series) As Int32
 
-        Dim fAFROffset1 As Single
-        Dim fAFROffset2 As Single
+        Dim fPreviousX As Single
+        Dim fX As Single
         Dim fDiff1 As Single
         Dim fDiff2 As Single
         Dim Index As Single
         Dim i As Single
-        Dim bIndex As Single
-        Dim AFROffset As Single
+        Dim PreviousIndex As Single
 
         Index = -1
-        AFROffset = 0
-        For i = AFROffset To TCSeries.XValues.Count - 1
-            fAFROffset1 = TCSeries.XValues(bIndex)
-            fAFROffset2 = TCSeries.XValues(i)
-            If (dXValue >= fAFROffset1 And dXValue <= fAFROffset2) Or _
-                    (dXValue <= fAFROffset1 And dXValue >= fAFROffset2) Then
+        For i = 0 To TCSeries.XValues.Count - 1
+            fPreviousX = TCSeries.XValues(PreviousIndex)
+            fX = TCSeries.XValues(i)
+            If (dXValue >= fPreviousX And dXValue <= fX) Or _
+                    (dXValue <= fPreviousX And dXValue >= fX) Then
                 ' select closest
-                fDiff1 = Math.Abs(dXValue - fAFROffset1)
-                fDiff2 = Math.Abs(fAFROffset2 - dXValue)
+                fDiff1 = Math.Abs(dXValue - fPreviousX)
+                fDiff2 = Math.Abs(fX - dXValue)
                 If fDiff1 < fDiff2 Then
-                    Index = bIndex
+                    Index = PreviousIndex
                 Else
                     Index = i
                 End If
 
                 Exit For
             End If
-            bIndex = i
+            PreviousIndex = i
         Next i
         Return Index
 
@@ -295,19 +288,19 @@ Partial Public Class UCWidebandFailsafe
             m_eInitialDragLocation = e
             ' Calculate the difference to the Upper Limit line
             Dim dXValue As Single
-            Dim fAFROffset1 As Single
-            Dim fAFROffset2 As Single
+            Dim fLowerIndex As Single
+            Dim fUpperIndex As Single
             dXValue = TCDragPointUpper.Series.XScreenToValue(e.X)
 
-            fAFROffset2 = XValueToIndex(dXValue, TCDragPointUpper.Series)
+            fUpperIndex = XValueToIndex(dXValue, TCDragPointUpper.Series)
 
             dXValue = TCDragPointLower.Series.XScreenToValue(e.X)
-            fAFROffset1 = XValueToIndex(dXValue, TCDragPointLower.Series)
-            Dim DiffLimLine2 As Double
-            Dim DiffLimLine1 As Double
-            If fAFROffset1 <> -1 And fAFROffset2 <> -1 Then
-                DiffLimLine2 = Math.Abs(TCDragPointUpper.Series.YValues(fAFROffset2) - TCDragPointUpper.Series.YScreenToValue(e.Y))
-                DiffLimLine1 = Math.Abs(TCDragPointLower.Series.YValues(fAFROffset1) - TCDragPointLower.Series.YScreenToValue(e.Y))
+            fLowerIndex = XValueToIndex(dXValue, TCDragPointLower.Series)
+            Dim DiffUpperLine As Double
+            Dim DiffLowerLine As Double
+            If fLowerIndex <> -1 And fUpperIndex <> -1 Then
+                DiffUpperLine = Math.Abs(TCDragPointUpper.Series.YValues(fUpperIndex) - TCDragPointUpper.Series.YScreenToValue(e.Y))
+                DiffLowerLine = Math.Abs(TCDragPointLower.Series.YValues(fLowerIndex) - TCDragPointLower.Series.YScreenToValue(e.Y))
             Else
                 m_eCurrentDragPointSeries = eCurrentDragPointSeries.None
                 m_DragPointXValue = -1
@@ -320,18 +313,18 @@ Partial Public Class UCWidebandFailsafe
             End If
 
             ' m_MAXCLICKDISTANCE is compared with a difference in Y-axis values, not pixels.
-            If DiffLimLine2 < DiffLimLine1 And DiffLimLine2 < m_MAXCLICKDISTANCE Then
+            If DiffUpperLine < DiffLowerLine And DiffUpperLine < m_MAXCLICKDISTANCE Then
                 m_eCurrentDragPointSeries = eCurrentDragPointSeries.Upper
-                m_DragPointXValue = TCDragPointUpper.Series.CalcXPos(fAFROffset2)
-                m_DragPointYValue = TCDragPointUpper.Series.CalcYPos(fAFROffset2)
-                m_PointIndex = fAFROffset2
+                m_DragPointXValue = TCDragPointUpper.Series.CalcXPos(fUpperIndex)
+                m_DragPointYValue = TCDragPointUpper.Series.CalcYPos(fUpperIndex)
+                m_PointIndex = fUpperIndex
 
                 Cursor = Cursors.SizeNS
-            ElseIf DiffLimLine2 >= DiffLimLine1 And DiffLimLine1 < m_MAXCLICKDISTANCE Then
+            ElseIf DiffUpperLine >= DiffLowerLine And DiffLowerLine < m_MAXCLICKDISTANCE Then
                 m_eCurrentDragPointSeries = eCurrentDragPointSeries.Lower
-                m_DragPointXValue = TCDragPointLower.Series.CalcXPos(fAFROffset1)
-                m_DragPointYValue = TCDragPointLower.Series.CalcYPos(fAFROffset1)
-                m_PointIndex = fAFROffset1
+                m_DragPointXValue = TCDragPointLower.Series.CalcXPos(fLowerIndex)
+                m_DragPointYValue = TCDragPointLower.Series.CalcYPos(fLowerIndex)
+                m_PointIndex = fLowerIndex
 
                 Cursor = Cursors.SizeNS
             Else
@@ -573,10 +566,10 @@ Partial Public Class UCWidebandFailsafe
     ''' Moves the selection by the given amount only while it stays inside the bounds of
     ''' m_UpperAFROffsets. At either end nothing happens.
     ''' </summary>
-    Private Sub PiShiftSelectedPoint(ByVal index As Int32)
-        If ((m_PointIndex + index) >= m_UpperAFROffsets.GetLowerBound(0)) _
-                And ((m_PointIndex + index) <= m_UpperAFROffsets.GetUpperBound(0)) Then
-            m_PointIndex += index
+    Private Sub PiShiftSelectedPoint(ByVal Offset As Int32)
+        If ((m_PointIndex + Offset) >= m_UpperAFROffsets.GetLowerBound(0)) _
+                And ((m_PointIndex + Offset) <= m_UpperAFROffsets.GetUpperBound(0)) Then
+            m_PointIndex += Offset
         End If
     End Sub
 

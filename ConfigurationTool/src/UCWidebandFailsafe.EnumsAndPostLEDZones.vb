@@ -68,12 +68,7 @@ Partial Public Class UCWidebandFailsafe
 
 #End Region ' Fields
 
-#Region " Properties "
-
-
-#End Region ' Properties
-
-#Region "Post O2 LED "
+#Region "Post-Org and Post-Red-LED View"
 
     Private Sub PostOrgLEDView_Update()
 
@@ -94,15 +89,15 @@ Partial Public Class UCWidebandFailsafe
     Private Sub PostOrgLEDView_Clear()
         ' Converting to Byte rounds to the nearest whole number and throws OverflowException
         ' outside 0..255.
-        Dim start As Byte = arcScaleRangePostOrg.StartValue
-        Dim en As Byte = arcScaleRangePostOrg.EndValue
+        Dim startValue As Byte = arcScaleRangePostOrg.StartValue
+        Dim endValue As Byte = arcScaleRangePostOrg.EndValue
 
         Me.ArcScaleComponent9.BeginUpdate()
         ' A transparent brush hides the band while it stays in the range collection. Disable
         ' relies on Clear alone to blank it.
         Me.arcScaleRangePostOrg.AppearanceRange.ContentBrush = New SolidBrushObject(Color.Transparent)
-        Me.arcScaleRangePostOrg.EndValue = en + m_LEDBarGraphMaxOffset
-        Me.arcScaleRangePostOrg.StartValue = start - m_LEDBarGraphMinOffset
+        Me.arcScaleRangePostOrg.EndValue = endValue + m_LEDBarGraphMaxOffset
+        Me.arcScaleRangePostOrg.StartValue = startValue - m_LEDBarGraphMinOffset
         Me.arcScaleRangePostOrg.Name = "4"
         Me.ArcScaleComponent9.Ranges.AddRange(New IRange() {arcScaleRangePostOrg})
         Me.ArcScaleComponent9.EndUpdate()
@@ -234,13 +229,13 @@ Partial Public Class UCWidebandFailsafe
     End Sub
 
     Private Sub PostRedLEDView_Clear()
-        Dim start As Byte = arcScaleRangePostRed.StartValue
-        Dim en As Byte = arcScaleRangePostRed.EndValue
+        Dim startValue As Byte = arcScaleRangePostRed.StartValue
+        Dim endValue As Byte = arcScaleRangePostRed.EndValue
 
         Me.ArcScaleComponent9.BeginUpdate()
         Me.arcScaleRangePostRed.AppearanceRange.ContentBrush = New SolidBrushObject(Color.Transparent)
-        Me.arcScaleRangePostRed.EndValue = en + m_LEDBarGraphMaxOffset
-        Me.arcScaleRangePostRed.StartValue = start - m_LEDBarGraphMinOffset
+        Me.arcScaleRangePostRed.EndValue = endValue + m_LEDBarGraphMaxOffset
+        Me.arcScaleRangePostRed.StartValue = startValue - m_LEDBarGraphMinOffset
         Me.arcScaleRangePostRed.Name = "5"
         Me.ArcScaleComponent9.Ranges.AddRange(New IRange() {arcScaleRangePostRed})
         Me.ArcScaleComponent9.EndUpdate()

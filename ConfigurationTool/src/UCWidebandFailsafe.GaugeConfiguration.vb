@@ -270,7 +270,7 @@ Partial Public Class UCWidebandFailsafe
             If (cbPreOrgLED.Checked) Then
                 PreOrgLED_Enable()
             Else
-                PreorgLED_Disable()
+                PreOrgLED_Disable()
             End If
 
             If (cbPostOrgLED.Checked) Then
@@ -479,7 +479,7 @@ Partial Public Class UCWidebandFailsafe
         PiSetGaugeColor()
     End Sub
 
-    Private Sub sliderNeedle_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles sliderIntensity.ValueChanged
+    Private Sub sliderIntensity_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles sliderIntensity.ValueChanged
         sliderIntensity.Text = "LED Display: " + sliderIntensity.Value.ToString
         PiSetGaugeColor()
     End Sub
@@ -489,12 +489,10 @@ Partial Public Class UCWidebandFailsafe
     ''' PiCheckPresetColors, so while the sliders pass through mixed values SelectedIndex drops to
     ''' -1 and this handler runs again.
     ''' </summary>
-    Private Sub RadioGroup1_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioGroup1.SelectedIndexChanged
-        Dim idx As Integer
+    Private Sub RadioGroup1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioGroup1.SelectedIndexChanged
         Dim ritems As DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup
         Dim strColor As String
 
-        idx = Me.RadioGroup1.SelectedIndex
         ritems = Me.RadioGroup1.Properties
 
         ' Guards against that -1, which would otherwise index Items(-1).
@@ -582,7 +580,7 @@ Partial Public Class UCWidebandFailsafe
     ''' <summary>
     ''' Example: c1 = 2, c0 = 1 and all others 0 at x = 3 gives 7. x ^ 0 is 1 even for x = 0.
     ''' </summary>
-    Private Function PiEvalutePolynomial(ByVal c5 As Double, ByVal c4 As Double, ByVal c3 As Double, ByVal c2 As Double, ByVal c1 As Double, ByVal c0 As Double, ByVal x As Double) As Double
+    Private Function PiEvaluatePolynomial(ByVal c5 As Double, ByVal c4 As Double, ByVal c3 As Double, ByVal c2 As Double, ByVal c1 As Double, ByVal c0 As Double, ByVal x As Double) As Double
         Return ((c5 * (x ^ 5)) + (c4 * (x ^ 4)) + (c3 * (x ^ 3)) + (c2 * (x ^ 2)) + (c1 * (x ^ 1)) + (c0 * (x ^ 0)))
     End Function
 
@@ -688,42 +686,42 @@ Partial Public Class UCWidebandFailsafe
     ''' </summary>
     Private Function PreRedLEDCheckLimit() As Boolean
 
-        Dim rangePreRedLEDTrackbar, rangePostInstLEDTrackbar As New DevExpress.XtraEditors.RangeTrackBarControl
+        Dim rangePreRedLEDTrackbar, rangeAdjacentLEDTrackbar As New DevExpress.XtraEditors.RangeTrackBarControl
 
         Const MIN_LED As Integer = 20
 
         rangePreRedLEDTrackbar = rangePreRedLED
         If (cbPreOrgLED.Checked) Then
-            rangePostInstLEDTrackbar = rangePreOrgLED
+            rangeAdjacentLEDTrackbar = rangePreOrgLED
         Else
-            rangePostInstLEDTrackbar = rangeGrnLED
+            rangeAdjacentLEDTrackbar = rangeGrnLED
         End If
 
 
-        If (rangePreRedLEDTrackbar.Value.Maximum >= rangePostInstLEDTrackbar.Value.Minimum) And cbPreRedLED.Checked Then
+        If (rangePreRedLEDTrackbar.Value.Maximum >= rangeAdjacentLEDTrackbar.Value.Minimum) And cbPreRedLED.Checked Then
             ' A single-LED pre red is moved below the neighbour when it sits above MIN_LED.
             ' Otherwise the neighbour is pushed up to start one past it.
             If (rangePreRedLEDTrackbar.Value.Maximum = rangePreRedLEDTrackbar.Value.Minimum) Then
                 If (rangePreRedLEDTrackbar.Value.Maximum > MIN_LED) Then
                     If (rangePreRedLEDTrackbar.Value.Maximum = rangePreRedLEDTrackbar.Value.Minimum) Then
                         ' Example: pre red 22 to 22 against green 20 to 30 becomes 19 to 19.
-                        rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePostInstLEDTrackbar.Value.Minimum - 1, rangePostInstLEDTrackbar.Value.Minimum - 1)
+                        rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangeAdjacentLEDTrackbar.Value.Minimum - 1, rangeAdjacentLEDTrackbar.Value.Minimum - 1)
                     Else
-                        rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Minimum, rangePostInstLEDTrackbar.Value.Minimum - 1)
+                        rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Minimum, rangeAdjacentLEDTrackbar.Value.Minimum - 1)
                     End If
-                ElseIf (rangePostInstLEDTrackbar.Value.Maximum = rangePostInstLEDTrackbar.Value.Minimum) Then
+                ElseIf (rangeAdjacentLEDTrackbar.Value.Maximum = rangeAdjacentLEDTrackbar.Value.Minimum) Then
                     ' Example: pre red 10 to 10 against green 10 to 10 moves green to 11 to 11.
-                    rangePostInstLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Maximum + 1, rangePreRedLEDTrackbar.Value.Maximum + 1)
+                    rangeAdjacentLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Maximum + 1, rangePreRedLEDTrackbar.Value.Maximum + 1)
                 Else
                     ' The neighbour keeps its maximum unless pre red reaches it. Example: pre red
                     ' 10 to 10 against green 8 to 15 gives green 11 to 15, against 8 to 9 gives 11 to 11.
-                    rangePostInstLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Maximum + 1, Math.Max(rangePreRedLEDTrackbar.Value.Maximum + 1, rangePostInstLEDTrackbar.Value.Maximum))
+                    rangeAdjacentLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(rangePreRedLEDTrackbar.Value.Maximum + 1, Math.Max(rangePreRedLEDTrackbar.Value.Maximum + 1, rangeAdjacentLEDTrackbar.Value.Maximum))
                 End If
 
             Else
                 ' Trims pre red to end one below the neighbour. Example: pre red 5 to 9 against
                 ' green 8 to 15 becomes 5 to 7.
-                rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(Math.Min(rangePreRedLEDTrackbar.Value.Minimum, rangePostInstLEDTrackbar.Value.Minimum - 1), rangePostInstLEDTrackbar.Value.Minimum - 1)
+                rangePreRedLEDTrackbar.EditValue = New DevExpress.XtraEditors.Repository.TrackBarRange(Math.Min(rangePreRedLEDTrackbar.Value.Minimum, rangeAdjacentLEDTrackbar.Value.Minimum - 1), rangeAdjacentLEDTrackbar.Value.Minimum - 1)
             End If
 
         End If

@@ -209,7 +209,7 @@ Partial Public Class UCWidebandFailsafe
         If cbPreOrgLED.Checked = True Then
             PreOrgLED_Enable()
         Else
-            PreorgLED_Disable()
+            PreOrgLED_Disable()
         End If
         m_barGraphChanged = 1
     End Sub
@@ -233,7 +233,7 @@ Partial Public Class UCWidebandFailsafe
         preOrgLEDView_Update()
 
     End Sub
-    Private Sub PreorgLED_Disable()
+    Private Sub PreOrgLED_Disable()
 
         ' The range is parked at 2–2 while disabled. The green check then falls back to pre-red,
         ' or to the placeholder.
@@ -265,51 +265,51 @@ Partial Public Class UCWidebandFailsafe
 
 
     Private Function GrnLEDCheckLimit() As Boolean
-        Dim preOrgTarget As New DevExpress.XtraEditors.RangeTrackBarControl
-        Dim preRedTarget As New DevExpress.XtraEditors.RangeTrackBarControl
+        Dim lowerTarget As New DevExpress.XtraEditors.RangeTrackBarControl
+        Dim upperTarget As New DevExpress.XtraEditors.RangeTrackBarControl
         Dim setValue As New DevExpress.XtraEditors.RangeTrackBarControl
         setValue = rangeGrnLED
         ' Green's lower neighbour is pre-orange if it is checked, else pre-red if that is checked.
         ' Otherwise it is the placeholder.
         If cbPreOrgLED.Checked = True Then
-            preOrgTarget = rangePreOrgLED
+            lowerTarget = rangePreOrgLED
         ElseIf cbPreRedLED.Checked = True Then
-            preOrgTarget = rangePreRedLED
+            lowerTarget = rangePreRedLED
         End If
 
-        ' Despite its name, preRedTarget here holds green's upper neighbour: post-orange if
-        ' checked, else post-red.
+        ' Green's upper neighbour is post-orange if it is checked, else post-red if that is
+        ' checked.
         If cbPostOrgLED.Checked = True Then
-            preRedTarget = rangePostOrgLED
+            upperTarget = rangePostOrgLED
         ElseIf cbPostRedLED.Checked = True Then
-            preRedTarget = rangePostRedLED
+            upperTarget = rangePostRedLED
         End If
 
         ' Green has no checkbox test and is always checked. A one-point green range pushes its
         ' lower neighbour down, and a wider one raises its own Minimum.
-        If setValue.Value.Minimum <= preOrgTarget.Value.Maximum And preOrgTarget.Left <> 0 Then
+        If setValue.Value.Minimum <= lowerTarget.Value.Maximum And lowerTarget.Left <> 0 Then
             If setValue.Value.Maximum = setValue.Value.Minimum Then
-                If preOrgTarget.Value.Maximum = preOrgTarget.Value.Minimum Then
-                    preOrgTarget.EditValue = New TrackBarRange(setValue.Value.Maximum - 1, setValue.Value.Maximum - 1)
+                If lowerTarget.Value.Maximum = lowerTarget.Value.Minimum Then
+                    lowerTarget.EditValue = New TrackBarRange(setValue.Value.Maximum - 1, setValue.Value.Maximum - 1)
                 Else
-                    preOrgTarget.EditValue = New TrackBarRange(Math.Min(preOrgTarget.Value.Minimum, setValue.Value.Minimum - 1), setValue.Value.Minimum - 1)
+                    lowerTarget.EditValue = New TrackBarRange(Math.Min(lowerTarget.Value.Minimum, setValue.Value.Minimum - 1), setValue.Value.Minimum - 1)
                 End If
             Else
-                setValue.EditValue = New TrackBarRange(preOrgTarget.Value.Maximum + 1, Math.Max(preOrgTarget.Value.Maximum + 1, setValue.Value.Maximum))
+                setValue.EditValue = New TrackBarRange(lowerTarget.Value.Maximum + 1, Math.Max(lowerTarget.Value.Maximum + 1, setValue.Value.Maximum))
             End If
         End If
 
         ' On the upper side, a one-point green range pushes the neighbour up, and a wider one
         ' lowers its own Maximum.
-        If setValue.Value.Maximum >= preRedTarget.Value.Minimum And preRedTarget.Left <> 0 Then
+        If setValue.Value.Maximum >= upperTarget.Value.Minimum And upperTarget.Left <> 0 Then
             If setValue.Value.Maximum = setValue.Value.Minimum Then
-                If preRedTarget.Value.Maximum = preRedTarget.Value.Minimum Then
-                    preRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, setValue.Value.Maximum + 1)
+                If upperTarget.Value.Maximum = upperTarget.Value.Minimum Then
+                    upperTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, setValue.Value.Maximum + 1)
                 Else
-                    preRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, Math.Max(setValue.Value.Maximum + 1, preRedTarget.Value.Maximum))
+                    upperTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, Math.Max(setValue.Value.Maximum + 1, upperTarget.Value.Maximum))
                 End If
             Else
-                setValue.EditValue = New TrackBarRange(Math.Min(setValue.Value.Minimum, preRedTarget.Value.Minimum - 1), preRedTarget.Value.Minimum - 1)
+                setValue.EditValue = New TrackBarRange(Math.Min(setValue.Value.Minimum, upperTarget.Value.Minimum - 1), upperTarget.Value.Minimum - 1)
             End If
         End If
 
@@ -363,11 +363,11 @@ Partial Public Class UCWidebandFailsafe
     Private Function PostOrgLEDCheckLimit() As Boolean
         Dim grnTarget As New DevExpress.XtraEditors.RangeTrackBarControl
         Dim setValue As New DevExpress.XtraEditors.RangeTrackBarControl
-        Dim posRedTarget As New DevExpress.XtraEditors.RangeTrackBarControl
+        Dim postRedTarget As New DevExpress.XtraEditors.RangeTrackBarControl
 
         grnTarget = rangeGrnLED
         setValue = rangePostOrgLED
-        If cbPostRedLED.Checked = True Then posRedTarget = rangePostRedLED
+        If cbPostRedLED.Checked = True Then postRedTarget = rangePostRedLED
 
         ' Green is compared without a Left test because it is always a real control. The test only
         ' applies while post-orange is checked.
@@ -393,27 +393,27 @@ Partial Public Class UCWidebandFailsafe
             End If
         End If
 
-        ' Post-red counts only while its checkbox is on. Otherwise posRedTarget is the placeholder
+        ' Post-red counts only while its checkbox is on. Otherwise postRedTarget is the placeholder
         ' at Left 0.
-        If setValue.Value.Maximum >= posRedTarget.Value.Minimum And posRedTarget.Left <> 0 And cbPostOrgLED.Checked = True Then
+        If setValue.Value.Maximum >= postRedTarget.Value.Minimum And postRedTarget.Left <> 0 And cbPostOrgLED.Checked = True Then
             If setValue.Value.Maximum = setValue.Value.Minimum Then
                 ' A one-point post-orange range above 20 moves itself below post-red. At 20 or
                 ' less, it pushes post-red up.
                 If setValue.Value.Maximum > 20 Then
                     If setValue.Value.Maximum = setValue.Value.Minimum Then
-                        setValue.EditValue = New TrackBarRange(posRedTarget.Value.Minimum - 1, posRedTarget.Value.Minimum - 1)
+                        setValue.EditValue = New TrackBarRange(postRedTarget.Value.Minimum - 1, postRedTarget.Value.Minimum - 1)
                     Else
-                        setValue.EditValue = New TrackBarRange(setValue.Value.Minimum, posRedTarget.Value.Minimum - 1)
+                        setValue.EditValue = New TrackBarRange(setValue.Value.Minimum, postRedTarget.Value.Minimum - 1)
                     End If
                 Else
-                    If posRedTarget.Value.Maximum = posRedTarget.Value.Minimum Then
-                        posRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, setValue.Value.Maximum + 1)
+                    If postRedTarget.Value.Maximum = postRedTarget.Value.Minimum Then
+                        postRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, setValue.Value.Maximum + 1)
                     Else
-                        posRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, Math.Max(setValue.Value.Maximum + 1, posRedTarget.Value.Maximum))
+                        postRedTarget.EditValue = New TrackBarRange(setValue.Value.Maximum + 1, Math.Max(setValue.Value.Maximum + 1, postRedTarget.Value.Maximum))
                     End If
                 End If
             Else
-                setValue.EditValue = New TrackBarRange(Math.Min(setValue.Value.Minimum, posRedTarget.Value.Minimum - 1), posRedTarget.Value.Minimum - 1)
+                setValue.EditValue = New TrackBarRange(Math.Min(setValue.Value.Minimum, postRedTarget.Value.Minimum - 1), postRedTarget.Value.Minimum - 1)
 
             End If
         End If

@@ -312,11 +312,11 @@ Partial Public Class UCWidebandFailsafe
     End Sub
 
 
-    Private Sub UCSafetyDevice_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub UCWidebandFailsafe_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         PiHandleResize()
     End Sub
 
-    Private Sub cboPressMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPressScale.SelectedIndexChanged
+    Private Sub cboPressScale_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPressScale.SelectedIndexChanged
 
         Dim localOldPressureMode = m_PressureMode
 
@@ -504,11 +504,6 @@ Partial Public Class UCWidebandFailsafe
             ' Limit lines are drawn after both axis units are settled, so they use the final
             ' scales.
             PiUpdateTChartLimitLines()
-
-            Dim highest As Single = -1
-            For Each s In m_WidebandFailsafe.DeviceConfigurationData.UpperLimit
-                If s > highest Then highest = s
-            Next
 
             ' This is only reached when every value above loaded without an exception.
             tmrConfigurationSave.Enabled = True

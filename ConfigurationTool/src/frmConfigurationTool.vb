@@ -187,7 +187,7 @@ Public Class frmConfigurationTool
 
         ' Each 50 ms pass reconnects any device in DeviceList that has dropped, until CancelAsync
         ' is called.
-        Do While Not CBool(CType(sender, BackgroundWorker).CancellationPending)
+        Do While Not CType(sender, BackgroundWorker).CancellationPending
 
             'Connect devices in DevicesList
             For Each dev As IDevice In m_CommsManager.DeviceList
@@ -197,7 +197,7 @@ Public Class frmConfigurationTool
             Next
 
             'If active device is connected, then dispatch pending comms
-            If CBool(m_CommsManager.ActiveDevice.IsConnected) Then
+            If m_CommsManager.ActiveDevice.IsConnected Then
                 ' Queued transmit data is only written while the active device is connected;
                 ' otherwise it stays queued.
                 m_CommsManager.WriteTxFIFO()
@@ -247,14 +247,14 @@ Public Class frmConfigurationTool
     End Sub
     Private Delegate Sub m_StatusChangedDelegate()
     Private Sub PiHandleStatusChange() Handles m_CommsManager.StatusChanged
-        If CBool(m_CommsManager.ActiveDevice.IsConnected) Then
+        If m_CommsManager.ActiveDevice.IsConnected Then
             ' Invoke runs the indicator update on the UI thread; from Load it is already on that
             ' thread and runs at once.
-            Dim m_delegate As m_StatusChangedDelegate = AddressOf PiHandleDeviceConnect
-            Me.Invoke(m_delegate)
+            Dim StatusDelegate As m_StatusChangedDelegate = AddressOf PiHandleDeviceConnect
+            Me.Invoke(StatusDelegate)
         Else
-            Dim m_delegate As m_StatusChangedDelegate = AddressOf PiHandleDeviceDisconnect
-            Me.Invoke(m_delegate)
+            Dim StatusDelegate As m_StatusChangedDelegate = AddressOf PiHandleDeviceDisconnect
+            Me.Invoke(StatusDelegate)
         End If
     End Sub
 
