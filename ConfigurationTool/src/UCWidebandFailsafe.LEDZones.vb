@@ -90,7 +90,7 @@ Partial Public Class UCWidebandFailsafe
 
 
 
-#Region "Preorg-LED View Ctrl"
+#Region "Pre-Org-LED View Ctrl"
 
     ''' <summary>
     ''' This redraws the arc and the MIN/MAX labels for any value change, including ones set by a
